@@ -1,0 +1,4 @@
+Partial Class UserNameBox
+    Inherits System.Windows.Forms.TextBox
+
+End Class

@@ -1,0 +1,16 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports System.Drawing.Imaging
+
+Public Class ClendarButton
+    Inherits Button
+
+    ''' <summary>
+    ''' The image is drawn after the base paint and stretched over the whole button, so it covers
+    ''' the text.
+    ''' </summary>
+    Protected Overloads Overrides Sub OnPaint(ByVal pevent As PaintEventArgs)
+        MyBase.OnPaint(pevent)
+        pevent.Graphics.DrawImage(My.Resources.calendar, New Rectangle(0, 0, Me.Width, Me.Height))
+    End Sub
+End Class
