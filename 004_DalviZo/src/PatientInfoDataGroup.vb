@@ -203,7 +203,7 @@ Public Class PatientInfoDataGroup
             Return email_
         End Get
         Set(ByVal value As String)
-            Me.SetValue("Email", value)
+            Me.SetValue("EMail", value)
         End Set
     End Property
     Public Property NextOfKin() As String
