@@ -88,7 +88,7 @@ Partial Class CSPSMain
         Me.ctlPatientView = New PatientExplorer.PatientView()
         Me.ctlPtExplorer = New PatientExplorer.PTExplorer()
         Me.ctlQAViewer = New PatientExplorer.QAViewer()
-        Me.ctlEventLogView = New CSError.EventLogView()
+        Me.ctlEventLogView = New EventLogView()
         Me.tmrStart = New System.Windows.Forms.Timer(Me.components)
         Me.tmrExit = New System.Windows.Forms.Timer(Me.components)
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
@@ -621,7 +621,7 @@ Partial Class CSPSMain
     Friend WithEvents tssInstitution As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ctlPtExplorer As PatientExplorer.PTExplorer
     Friend WithEvents ctlToolsPanel As CSAdmin.ToolsPanel
-    Friend WithEvents ctlEventLogView As CSError.EventLogView
+    Friend WithEvents ctlEventLogView As EventLogView
     Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
     Friend WithEvents tmrStart As System.Windows.Forms.Timer
     Friend WithEvents tmrExit As System.Windows.Forms.Timer

@@ -264,6 +264,7 @@ Public Class CSPSMain
             IndicateDB()
 
             Me.ctlPatientView.ConnectionString = g_ConnectionString
+            Me.ctlPtExplorer.ConnectionString = g_ConnectionString
             Me.ctlEventLogView.ConnectionString = g_ConnectionString
             Me.ctlEventLogView.LanguageID = My.Settings.LanguageID
             Me.ctlQAViewer.ConnectionString = g_ConnectionString
@@ -283,6 +284,7 @@ Public Class CSPSMain
             End Select
 
             Me.ctlPatientView.UserInfo = g_Security.ToString()
+            Me.ctlPtExplorer.UserInfo = g_Security.ToString()
 
             If g_Security.CanViewPatientIdentifier Then
                 Me.mnuOpenPatient.Visible = True
@@ -369,6 +371,28 @@ Public Class CSPSMain
             Me.tmrExit.Start()
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Shows the view of the selected bar item and hides the others. The items are told apart by
+    ''' their image, since lower user types have fewer items.
+    ''' </summary>
+    Private Sub barMain_SelectionChanged(ByVal sender As Object, ByVal e As SelectionChangedEventArgs)
+        Dim imageIndex As Integer = -1
+        For Each item As ButtonListBarItem In Me.barMain.Items
+            If item.Selected Then imageIndex = item.ImageIndex
+        Next
+        Me.ctlPtExplorer.Visible = False
+        Me.ctlPatientView.Visible = (imageIndex = 7)
+        Me.ctlReports.Visible = (imageIndex = 0)
+        Me.ctlQAViewer.Visible = (imageIndex = 8)
+        Me.ctlToolsPanel.Visible = (imageIndex = 4)
+        Me.ctlEventLogView.Visible = (imageIndex = 5)
+        If Me.ctlReports.Visible Then
+            Me.ctlReports.Open(g_UserID, g_InstitutionID, g_Security.HomeInstitutionAbbrev, g_Security.AccessLevel, g_Security.UserType, g_ConnectionString)
+        ElseIf Me.ctlEventLogView.Visible Then
+            Me.ctlEventLogView.Open()
+        End If
     End Sub
 
     Private Sub DetermineLocalDB()

@@ -188,7 +188,7 @@ Public Class EventLogFilter
             End If
         End If
         'we only show log of current institution
-        If g_Security.UserType <> CSUser.UserTypeIDs.SystemAdministrator Then
+        If g_Security.UserType <> PtDataAdaptor.UID.UserTypes.SystemAdmin Then
             condition = String.Format("[InstitutionID]={0}", g_InstitutionID)
             If isAdded Then
                 _conditionBuilder.Append(" AND " + condition)
@@ -199,7 +199,7 @@ Public Class EventLogFilter
         End If
         ' With "All" selected no time clause is added, and StartDate and EndDate keep their
         ' previous values.
-        If ctlLogTime.SelectedIndex <> LoggedTime.LoggedTimeTypes.All Then
+        If ctlLogTime.SelectedIndex <> LoggedTime.LoggedTimeTypes.AnyTime Then
             ' DateSerial rolls the extra day into the next month or year, so on 31 January this
             ' gives 1 February. The end bound then becomes 23:59:59.99 of that day.
             EndDate = DateSerial(Date.Today.Year, Date.Today.Month, Date.Today.Day + 1)
