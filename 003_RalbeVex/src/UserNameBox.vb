@@ -1,9 +1,22 @@
 Imports System.Data.SqlClient
 
-Friend Class UserNameBox
+Public Class UserNameBox
     Inherits TextBox
 
     Public Event UserNameChanged As EventHandler 'this is raised when the Username is successfully selected or validated.
+
+    ''' <summary>
+    ''' The logged-on database, where names are looked up. The host sets it when it opens the
+    ''' filter that holds this box.
+    ''' </summary>
+    Public Property ConnectionString() As String
+        Get
+            Return My.Settings.csConnectionString
+        End Get
+        Set(ByVal value As String)
+            My.Settings.csConnectionString = value
+        End Set
+    End Property
 
     Private _PersonID As String
     Public ReadOnly Property PersonID() As String

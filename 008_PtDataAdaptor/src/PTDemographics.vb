@@ -190,7 +190,7 @@ Public Class PTDemographics
             If value IsNot Nothing Then
                 ' Only the first character is kept, upper-cased, so "female" becomes "F". A single
                 ' character is trimmed, so " " becomes empty.
-                If value.Length = 1 Then
+                If value.Length <= 1 Then
                     v = value.ToUpper.Trim
                 Else
                     v = value.Substring(0, 1).ToUpper

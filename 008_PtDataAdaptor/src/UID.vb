@@ -7,18 +7,49 @@ Imports System.Xml
 ''' </summary>
 Public Class UID
     ' this class cane be used to construct a UID object needed for the access to the data 
+    ' The other parts name the user types and access levels differently. Each of their names is an
+    ' alias of one level below, chosen by meaning, so that the callers' >= tests hold:
+    '   NoAccess (-1) < SystemUser (0) < DataAuditor (1) < Researcher (2) < SiteAdmin (3) < SystemAdmin (255)
+    '   ClinicalSupervisor (1) < Tier1DM (2) < Tier2DM (3): 002 CSPSMain shows the event log and data
+    '   dictionary from ClinicalSupervisor up and the tools from Tier2DM up.
+    '   None and All are the callers' "no restriction" type (013 report editing, 011 home institution).
+    '   Access levels: Institution = Hospital; Global and Superuser = AllPatients.
     Enum UserTypes
         NoAccess = -1
         SystemUser = 0
+        CareWare = 0
+        Contributor = 0
+        DataEncoder = 0
+        LabAssistant = 0
         DataAuditor = 1
+        ClinicalSupervisor = 1
+        Monitor = 1
         Researcher = 2
+        Tier1DM = 2
+        Investigator = 2
+        CC = 2
         SiteAdmin = 3
+        Tier2DM = 3
+        Admin = 3
+        Administrators = 3
+        PersonalAdmin = 3
         SystemAdmin = 255
+        SysAdmin = 255
+        SystemAdministrator = 255
+        ExtendedSystemAdministrator = 255
+        BuiltIn = 255
+        Developer = 255
+        Developers = 255
+        All = 255
+        None = 255
     End Enum
     Enum AccessLevels
         AccessGroup = 0
         Hospital = 1
+        Institution = 1
         AllPatients = 2
+        [Global] = 2
+        Superuser = 2
     End Enum
 
 #Region "Initialization"

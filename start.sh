@@ -1,0 +1,10 @@
+#!/usr/bin/env bash
+# Starts the program: MariaDB and the SQL Server stand-in (db/start.sh), then LanleTo under Mono
+# (under Xvfb where there is no display).
+set -euo pipefail
+cd "$(dirname "$0")"
+bash db/start.sh
+dotnet build 002_LanleTo/src/LanleTo.vbproj -nologo -v q
+export MONO_IOMAP=all
+exe=002_LanleTo/src/bin/Debug/LanleTo.exe
+if [ -n "${DISPLAY:-}" ]; then exec mono "$exe"; else exec xvfb-run -a mono "$exe"; fi
