@@ -59,6 +59,6 @@ Partial Class DatePicker
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents txtDate As TextBox
+    Friend WithEvents txtDate As System.Windows.Forms.TextBox
     Friend WithEvents Button1 As Panel
 End Class

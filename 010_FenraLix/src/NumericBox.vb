@@ -6,7 +6,7 @@ Imports System.ComponentModel
 ''' leaving, and checks optional bounds and an output format read by ParseAttrs.
 ''' </summary>
 Public Class NumericBox
-  Inherits TextBox
+  Inherits System.Windows.Forms.TextBox
 
   ''' <summary>
   ''' The position of "-" and "." is not checked, so text such as "1-2" can be typed; OnValidating

@@ -437,5 +437,6 @@ Public Class OptionBox
         None = 0
         [Single] = 1
         UnderLine = 2
+        Solid = [Single]
     End Enum
 End Class

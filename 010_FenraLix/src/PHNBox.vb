@@ -6,7 +6,7 @@ Imports System.ComponentModel
 ''' number; otherwise it takes free text up to 25 characters.
 ''' </summary>
 Public Class PHNBox
-  Inherits TextBox
+  Inherits System.Windows.Forms.TextBox
 
 
   Private _originalPhn As String = String.Empty

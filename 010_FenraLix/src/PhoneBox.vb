@@ -6,7 +6,7 @@ Imports System.ComponentModel
 ''' extension.
 ''' </summary>
 Public Class PhoneBox
-  Inherits TextBox
+  Inherits System.Windows.Forms.TextBox
 
 
   ''' <summary>

@@ -12,6 +12,9 @@ Partial Public Class PostalCodeBox
 		PostalCode
 		ZipCode
 		Other
+		Postal = PostalCode
+		Zip = ZipCode
+		Alphanumeric = Other
 	End Enum
 
 	''' <summary>
