@@ -33,10 +33,10 @@ Partial Class EventLogDialog
         Dim PatientIDLabel As System.Windows.Forms.Label
         Dim EntityIDLabel As System.Windows.Forms.Label
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(EventLogDialog))
-        Me.EventLogDataSet = New LanleTo.EventLogDataSet()
+        Me.EventLogDataSet = New RalbeVex.EventLogDataSet()
         Me.vEventLogBindingSource = New System.Windows.Forms.BindingSource(Me.components)
-        Me.vEventLogTableAdapter = New LanleTo.EventLogDataSetTableAdapters.vEventLogTableAdapter()
-        Me.TableAdapterManager = New LanleTo.EventLogDataSetTableAdapters.TableAdapterManager()
+        Me.vEventLogTableAdapter = New RalbeVex.EventLogDataSetTableAdapters.vEventLogTableAdapter()
+        Me.TableAdapterManager = New RalbeVex.EventLogDataSetTableAdapters.TableAdapterManager()
         Me.EventLogIDLabel1 = New System.Windows.Forms.Label()
         Me.LogTimeLabel1 = New System.Windows.Forms.Label()
         Me.LevelLabel1 = New System.Windows.Forms.Label()
@@ -136,7 +136,7 @@ Partial Class EventLogDialog
         '
         Me.TableAdapterManager.BackupDataSetBeforeUpdate = False
         Me.TableAdapterManager.Connection = Nothing
-        Me.TableAdapterManager.UpdateOrder = LanleTo.EventLogDataSetTableAdapters.TableAdapterManager.UpdateOrderOption.InsertUpdateDelete
+        Me.TableAdapterManager.UpdateOrder = RalbeVex.EventLogDataSetTableAdapters.TableAdapterManager.UpdateOrderOption.InsertUpdateDelete
         '
         'EventLogIDLabel1
         '
@@ -294,10 +294,10 @@ Partial Class EventLogDialog
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents EventLogDataSet As EventLogDataSet
+    Friend WithEvents EventLogDataSet As RalbeVex.EventLogDataSet
     Friend WithEvents vEventLogBindingSource As System.Windows.Forms.BindingSource
-    Friend WithEvents vEventLogTableAdapter As EventLogDataSetTableAdapters.vEventLogTableAdapter
-    Friend WithEvents TableAdapterManager As EventLogDataSetTableAdapters.TableAdapterManager
+    Friend WithEvents vEventLogTableAdapter As RalbeVex.EventLogDataSetTableAdapters.vEventLogTableAdapter
+    Friend WithEvents TableAdapterManager As RalbeVex.EventLogDataSetTableAdapters.TableAdapterManager
     Friend WithEvents EventLogIDLabel1 As System.Windows.Forms.Label
     Friend WithEvents LogTimeLabel1 As System.Windows.Forms.Label
     Friend WithEvents LevelLabel1 As System.Windows.Forms.Label

@@ -27,7 +27,7 @@ Friend Class EventLogDialog
         If TabControl1.SelectedIndex = 1 Then
             If Not _detailReady Then
                 ' File is only generated once, but need to check whether an output is required
-                _logFile = EventLogDataSet.OutputEventLogData(EventLogID)
+                _logFile = EventLogDataSet.OutputEventLogData(EventLogID, g_ConnectionString)
 
                 If _logFile.Length > 0 Then
                     WebBrowser1.Navigate(_logFile)

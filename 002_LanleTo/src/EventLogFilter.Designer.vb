@@ -48,7 +48,7 @@ Partial Class EventLogFilter
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
         Me.txtEntityID = New FenraLix.NumericBox()
         Me.txtPatientID = New FenraLix.NumericBox()
-        Me.txtUserID = New LanleTo.UserNameBox()
+        Me.txtUserID = New RalbeVex.UserNameBox()
         Me.ctlLogTime = New LanleTo.LoggedTime()
         Me.tmrRefresh = New System.Windows.Forms.Timer(Me.components)
         Me.ToolStrip1.SuspendLayout()
@@ -250,7 +250,7 @@ Partial Class EventLogFilter
     Friend WithEvents Label5 As Label
     Friend WithEvents cboAccessType As ComboBox
     Friend WithEvents Label6 As Label
-    Friend WithEvents txtUserID As UserNameBox
+    Friend WithEvents txtUserID As RalbeVex.UserNameBox
     Friend WithEvents Label7 As Label
     Friend WithEvents txtPatientID As FenraLix.NumericBox
     Friend WithEvents Label8 As Label

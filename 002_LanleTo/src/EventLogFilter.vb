@@ -1,5 +1,6 @@
 Imports System.Text
 Imports FenraLix
+Imports RalbeVex
 
 Public Class EventLogFilter
 
@@ -50,6 +51,7 @@ Public Class EventLogFilter
             ' with the same connection string does nothing and keeps the current selections.
             _init = True
             _connectionString = connectionString
+            txtUserID.ConnectionString = connectionString
             PopulateControls()
             BuildSearchCondition()
             _init = False

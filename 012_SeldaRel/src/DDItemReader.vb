@@ -48,6 +48,11 @@ Public Class DDItemReader
         End Set
     End Property
 
+    ''' <summary>
+    ''' Back colour of the row titles.
+    ''' </summary>
+    Public Property CaptionBackColor As Color
+
     Public Property FullView As Boolean
         Get
             Return _FullView

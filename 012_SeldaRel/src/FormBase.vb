@@ -639,7 +639,7 @@ Public Class FormBase
             sRatio = CSng(Me.CreateGraphics.DpiX / 96)
             ' Uses page 1 only and floors to one decimal. Example: 900 px client at 96 DPI
             ' with an 1100 px page gives floor(8.18)/10 = 0.8.
-            Dim newRatio As Single = System.Math.Floor(clHeight / (pg.Paper.g.Height * sRatio) * 10) / 10
+            Dim newRatio As Single = System.Math.Floor(clHeight / (pg.Paper.UnzoomedSize.Height * sRatio) * 10) / 10
             ZoomRatio = newRatio
         End If
     End Sub
@@ -653,8 +653,8 @@ Public Class FormBase
         For Each c As Control In Controls
             If TypeOf (c) Is PageBase Then
                 Dim pg As PageBase = DirectCast(c, PageBase)
-                If pg.Paper.g.Width > pageWidth Then
-                    pageWidth = pg.Paper.g.Width
+                If pg.Paper.UnzoomedSize.Width > pageWidth Then
+                    pageWidth = pg.Paper.UnzoomedSize.Width
                 End If
             End If
         Next

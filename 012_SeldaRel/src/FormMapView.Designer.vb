@@ -25,8 +25,8 @@ Partial Class FormMapView
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormMapView))
         Me.Panel1 = New System.Windows.Forms.Panel()
-        Me.btnMissing = New SeldaRel.SmallIconButton()
-        Me.btnClear = New SeldaRel.SmallIconButton()
+        Me.btnMissing = New FenraLix.SmallIconButton()
+        Me.btnClear = New FenraLix.SmallIconButton()
         Me.txtSearch = New System.Windows.Forms.TextBox()
         Me.btnNext = New System.Windows.Forms.Button()
         Me.btnLast = New System.Windows.Forms.Button()
@@ -59,7 +59,7 @@ Partial Class FormMapView
         '
         'btnMissing
         '
-        Me.btnMissing.ButtonType = SeldaRel.SmallIconButton.ButtonTypes.Check
+        Me.btnMissing.ButtonType = FenraLix.SmallIconButton.ButtonTypes.Check
         Me.btnMissing.FlatAppearance.BorderSize = 0
         resources.ApplyResources(Me.btnMissing, "btnMissing")
         Me.btnMissing.Name = "btnMissing"
@@ -68,7 +68,7 @@ Partial Class FormMapView
         '
         'btnClear
         '
-        Me.btnClear.ButtonType = SeldaRel.SmallIconButton.ButtonTypes.Cancel
+        Me.btnClear.ButtonType = FenraLix.SmallIconButton.ButtonTypes.Cancel
         Me.btnClear.FlatAppearance.BorderSize = 0
         resources.ApplyResources(Me.btnClear, "btnClear")
         Me.btnClear.Name = "btnClear"

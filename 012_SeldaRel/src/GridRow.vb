@@ -125,7 +125,7 @@ Public Class GridRow
                     Dim mc As MultipleChoice = CType(elem, MultipleChoice)
                     mc.ClearData()
                 Case ElementTypes.NumericBox
-                    Dim c As PtDataAdaptor.SNumericBox = CType(elem, PtDataAdaptor.SNumericBox)
+                    Dim c As SNumericBox = CType(elem, SNumericBox)
                     If c.Text.Length > 0 Then c.Text = String.Empty
                     c = Nothing
                 Case ElementTypes.PromptedTextBox
@@ -211,7 +211,7 @@ Public Class GridRow
                             pElement.Parse(cellNode)
                             _elements.Add(pElement)
                         Case "numericbox"
-                            Dim number As PtDataAdaptor.SNumericBox = New PtDataAdaptor.SNumericBox(Font, Styles, String.Empty)
+                            Dim number As SNumericBox = New SNumericBox(Font, Styles, String.Empty)
                             number.Parse(cellNode)
                             _elements.Add(number)
                             AddColumn(number.DataFieldName, number.Description, number.Code)
@@ -304,7 +304,7 @@ Public Class GridRow
                         par.Offset = location
                         _elements.Add(par)
                     Case ElementTypes.Labelfield
-                        Dim item As New PtDataAdaptor.SLabelField(Font, Styles, String.Empty)
+                        Dim item As New SLabelField(Font, Styles, String.Empty)
                         item.Open(e.XML)
                         item.Offset = location
                         ' Only a column flagged as the row index gets the 1-based row number,

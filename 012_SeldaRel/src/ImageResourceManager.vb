@@ -10,7 +10,7 @@ Public Class ImageResourceManager
     Dim _settingFile As String
     Private _targetFile As String
     Public Sub New()
-        SettingPath = System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanleTo\PageSettings")
+        SettingPath = System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), Path.Combine("LanleTo", "PageSettings"))
         _imageDS = New ImageResourcesDataSet
         _settingFile = Path.Combine(SettingPath, "image_resources.xml")
         LoadSettings()

@@ -15,6 +15,19 @@ Friend Module Module2
     Friend g_ZoomRatio As Single = 1
     Friend g_ScaleRatio As Single = 1
 
+    ''' <summary>
+    ''' Sets the user globals from the user's UID XML.
+    ''' </summary>
+    Friend Sub ParseUserProfile(ByVal userInfo As String)
+        Dim user As New PtDataAdaptor.UID(userInfo)
+        g_userID = user.UserID
+        g_userName = user.UserName
+        g_userType = CShort(user.UserType)
+        g_homeInstitutionID = CShort(user.HomeInstitutionID)
+        g_homeInstitutionName = user.HomeInstitutionName
+        g_accessLevel = CShort(user.AccessLevel)
+    End Sub
+
     Friend Function ParseFont(ByVal strFont As String) As Font
 
         Try

@@ -597,9 +597,9 @@ Public Class PageBase
                 element.Parse(node)
                 _pageElements.Add(element)
 
-                Dim clmns As New List(Of SColumn)()
+                Dim clmns As New List(Of DalviZo.SColumn)()
                 For i As Integer = 0 To element.Columns.Count - 1
-                    clmns.Add(New SColumn(element.Columns(i).ColumnName))
+                    clmns.Add(New DalviZo.SColumn(element.Columns(i).ColumnName))
                 Next
 
                 _dataSource.AddTable(element.TableName, element.Description, clmns, PageID)

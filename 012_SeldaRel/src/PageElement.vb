@@ -19,6 +19,11 @@ Public MustInherit Class PageElement
         Screen = 0
         Print = 1
         Cursor = 2
+        ' Modes the elements test for; the page itself draws only Screen and Print.
+        Layout = 3
+        dmContour = 4
+        DisplayOnly = 5
+        Editing = 6
     End Enum
 
     '''<summary>
@@ -1652,7 +1657,7 @@ Public MustInherit Class PageElement
         Return _zoomLocation.ZoomLocation
     End Function
 
-    Public Sub DrawTextBox(ByVal canvas As Drawing.Graphics, ByVal drawMode As DrawModes, ByVal box As TextBox, ByVal underLine As Boolean, ByVal rect As Rectangle)
+    Public Sub DrawTextBox(ByVal canvas As Drawing.Graphics, ByVal drawMode As DrawModes, ByVal box As Windows.Forms.TextBox, ByVal underLine As Boolean, ByVal rect As Rectangle)
 
         Dim sf As New Drawing.StringFormat
         ' A multiline box is always drawn top-left aligned with a dark gray border. drawMode,

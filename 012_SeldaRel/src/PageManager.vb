@@ -8,7 +8,7 @@ Public Class PageManager
     Private _settingDs As New PageSettingsDataSet
     Private _settingFile As String
     Public Sub New()
-        SettingPath = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "LanleTo\PageSettings")
+        SettingPath = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), Path.Combine("LanleTo", "PageSettings"))
         _settingFile = Path.Combine(SettingPath, "PageSettings.xml")
         LoadSettings()
     End Sub

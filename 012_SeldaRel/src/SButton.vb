@@ -70,7 +70,7 @@ Public Class SButton
         Next
 
         For Each xChild As Xml.XmlNode In xNode.ChildNodes
-            If xChild.NodeType = Xml.XmlNodeType.Element Then
+            If xChild.NodeType = System.Xml.XmlNodeType.Element Then
                 ParseAttribute(xChild.Name, xChild.InnerText)
             End If
         Next

@@ -289,7 +289,7 @@ Public Class SCaption
         Next
 
         For Each xChild As Xml.XmlNode In xNode.ChildNodes
-            If xChild.NodeType = Xml.XmlNodeType.Element Then
+            If xChild.NodeType = System.Xml.XmlNodeType.Element Then
                 ParseAttribute(xChild.Name, xChild.InnerText)
             End If
         Next

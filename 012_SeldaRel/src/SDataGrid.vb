@@ -133,7 +133,7 @@ Public Class SDataGrid
                 ParseAttribute(attr.Name, attr.Value)
             Next
             For Each child As System.Xml.XmlNode In xNode.ChildNodes
-                If (child.NodeType = Xml.XmlNodeType.Element) Then
+                If (child.NodeType = System.Xml.XmlNodeType.Element) Then
                     If String.Compare(child.Name, "Column", True) = 0 Then
                         Dim col As New SColumn(BaseFont, Me.Styles, TableName, child)
                         _columns.Add(col)

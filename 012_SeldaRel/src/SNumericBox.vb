@@ -343,7 +343,7 @@ Public Class SNumericBox
         Next
 
         For Each child As XmlNode In xNode.ChildNodes
-            If child.NodeType = Xml.XmlNodeType.Element Then
+            If child.NodeType = System.Xml.XmlNodeType.Element Then
                 Select Case child.Name.ToLower
                     Case "caption", "label"
                         _caption.Parse(child)

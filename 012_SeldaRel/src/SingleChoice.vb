@@ -459,7 +459,7 @@ Public Class SingleChoice
         Next
 
         For Each childNode As Xml.XmlNode In xNode.ChildNodes
-            If childNode.NodeType = Xml.XmlNodeType.Element Then
+            If childNode.NodeType = System.Xml.XmlNodeType.Element Then
                 Select Case childNode.Name.ToLower
                     Case "caption", "label"
                         _caption.Parse(childNode)

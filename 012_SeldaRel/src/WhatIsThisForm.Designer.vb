@@ -22,7 +22,7 @@ Partial Class WhatIsThisForm
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-      Me.ctlDdReader = New DDReader()
+      Me.ctlDdReader = New DDItemReader()
       Me.SuspendLayout()
       '
       'ctlDdReader
@@ -50,5 +50,5 @@ Partial Class WhatIsThisForm
 
     End Sub
 
-    Friend WithEvents ctlDdReader As DDReader
+    Friend WithEvents ctlDdReader As DDItemReader
 End Class
