@@ -443,7 +443,8 @@ Friend Class SystemUserDialog
                 ' The procedure's return value is read as a bit into @Result.
                 cmd.Parameters.Add("@Result", SqlDbType.Bit).Direction = ParameterDirection.ReturnValue
 
-                Dim encryption = New CSUser.Encryption("<encryption-key>")
+                ' The same key as the logon (CSUser.CSSecurity), or a reset password could not log on.
+                Dim encryption = New PtDataAdaptor.Encryption("ENCRYPTION_KEY_PLACEHOLDER")
 
                 Dim encryptedPassword As String = encryption.EncryptData(newPassword)
                 Dim p0 As SqlParameter = New SqlParameter("@UserID", targetUserID)

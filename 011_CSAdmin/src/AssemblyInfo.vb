@@ -1,0 +1,2 @@
+' The test project reaches the Friend dialogs and lists of this part.
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("CSAdmin.Tests")>
