@@ -161,7 +161,7 @@ Friend Class PatientInfoBar
                 End If
 
                 ' Only system administrators see the internal database ID.
-                If g_UserInfo.UserType = PatientExplorer.UserTypes.SysAdmin Then
+                If g_UserInfo.UserType = PtDataAdaptor.UID.UserTypes.SysAdmin Then
                     PIDLabel.Text = $"DB ID: ({g_PatientInfo.PatientID})"
                     PIDLabel.Visible = True
                 Else

@@ -191,7 +191,17 @@ Public Class UID
 
 #Region "Methods"
     Public Sub Clear()
-
+        ' Back to the values of a new record, so a second Parse keeps nothing of the first.
+        _UserID = 0
+        _UserName = String.Empty
+        _userType = UserTypes.SystemUser
+        _AccessLevel = AccessLevels.AccessGroup
+        _HomeInstitutionID = 0
+        _HomeInstitutionName = String.Empty
+        _HomeInstitutionAbbrev = String.Empty
+        _HomeInstitutionCode = String.Empty
+        _CanViewPatientID = False
+        _AllowCopyDataDictionary = False
     End Sub
 
     Public Sub Parse(ByVal xmlString As String)
