@@ -227,6 +227,7 @@ Public Class CSPSMain
         If Logon() Then
             EnsureWorkingFolder()
             m_toolTip = New ToolTip()
+            Me.barMain.ToolTip = m_toolTip
             Me.barMain.ImageList = Me.ilsIcons32
             dbItems(0) = New ButtonListBarItem(My.Resources.A006, 7, My.Resources.A007)
             dbItems(1) = New ButtonListBarItem(My.Resources.A008, 0, My.Resources.A009)

@@ -135,7 +135,7 @@ Friend Class EventLogDialog
                     Using cmd As New SqlCommand("usp_RestoreFormDataFromLog", con) With {.CommandType = CommandType.StoredProcedure}
                         cmd.Parameters.Add(New SqlParameter("@EventLogID", _eventLogID))
                         cmd.Parameters.Add(New SqlParameter("@CurrentUserID", g_UserID))
-                        cmd.Parameters.Add(New SqlParameter("@CurrentUserInstitution", g_HomeInstitution))
+                        cmd.Parameters.Add(New SqlParameter("@CurrentUserInstitution", g_InstitutionID))
 
                         con.Open()
                         cmd.ExecuteNonQuery()
