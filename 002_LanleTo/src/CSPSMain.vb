@@ -429,7 +429,7 @@ Public Class CSPSMain
                 End If
                 retry -= 1
             End While
-            If Not IsPortOpen("dbserver.example", 1433) Then
+            If Not IsPortOpen(My.Settings.DatabaseServer, 1433) Then
                 MsgBox(My.Resources.A001, MsgBoxStyle.Critical)
             Else
                 MsgBox(My.Resources.A002, MsgBoxStyle.Critical)
@@ -762,7 +762,7 @@ Public Class CSPSMain
             Dim strHostName As String = String.Empty
             Dim wc = New WebClient()
 
-            strHostName = wc.DownloadString("http://checkip.dyndns.org/")
+            strHostName = wc.DownloadString(My.Settings.ExternalIpUrl)
             ' Take the first dotted-quad in the response. No match throws, and that exception is
             ' shown and turned into "".
             strHostName = New Regex("\d{1,3}\.\d{1,3}\.\d{1,3}\.\d{1,3}").Matches(strHostName)(0).ToString()

@@ -175,6 +175,24 @@ Namespace My
                 Return CType(Me("LocalConnectionString"),String)
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("127.0.0.1")>  _
+        Public ReadOnly Property DatabaseServer() As String
+            Get
+                Return CType(Me("DatabaseServer"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1/")>  _
+        Public ReadOnly Property ExternalIpUrl() As String
+            Get
+                Return CType(Me("ExternalIpUrl"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 

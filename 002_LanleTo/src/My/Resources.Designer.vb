@@ -290,7 +290,7 @@ Namespace My.Resources
         End Property
 
         ''' <summary>
-        '''   Looks up a localized string similar to Unknown user name..
+        '''   Looks up a localized string similar to The user name or password is wrong..
         ''' </summary>
         Friend ReadOnly Property A041() As String
             Get
