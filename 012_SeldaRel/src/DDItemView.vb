@@ -30,10 +30,19 @@ Public Class DDItemView
         Text = 255
     End Enum
 
+    ''' <summary>
+    ''' The program passes the user's reach: home institution 1 (AllRead) edits everything, a
+    ''' Tier1DM (SameInstitution) edits definitions, anyone else (IndividualItem) and the data
+    ''' form's F2 (None) only read.
+    ''' </summary>
     Public Enum EditLevels
         FullControl = 0
         DefinitionOnly = 1
         [ReadOnly] = 2
+        AllRead = 0
+        SameInstitution = 1
+        IndividualItem = 2
+        None = 2
     End Enum
 
     Public Event ItemDeleted As System.EventHandler

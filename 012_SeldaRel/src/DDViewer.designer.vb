@@ -29,7 +29,7 @@ Partial Class DDViewer
         Me.TreeNodeImageList = New System.Windows.Forms.ImageList(Me.components)
         Me.ctlDefinition = New SeldaRel.DDItemView()
         Me.ctlCatView = New SeldaRel.CategoryView()
-        Me.ctlReader = New SeldaRel.DDReader()
+        Me.ctlReader = New SeldaRel.DDItemReader()
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.mnuAddCategory = New System.Windows.Forms.ToolStripMenuItem()
         CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -147,7 +147,7 @@ Partial Class DDViewer
     Friend WithEvents ctlDefinition As SeldaRel.DDItemView
     Friend WithEvents TreeNodeImageList As ImageList
     Friend WithEvents ctlCatView As CategoryView
-    Friend WithEvents ctlReader As DDReader
+    Friend WithEvents ctlReader As DDItemReader
     Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
     Friend WithEvents mnuAddCategory As ToolStripMenuItem
 End Class

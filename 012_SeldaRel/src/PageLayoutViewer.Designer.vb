@@ -31,7 +31,7 @@ Partial Class PageLayoutViewer
         Me.TreeNodeImageList = New System.Windows.Forms.ImageList(Me.components)
         Me.ctlDefinition = New DDItemView()
         Me.ctlCatView = New CategoryView()
-        Me.ctlReader = New DDReader()
+        Me.ctlReader = New DDItemReader()
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.mnuAddCategory = New System.Windows.Forms.ToolStripMenuItem()
         CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -145,7 +145,7 @@ Partial Class PageLayoutViewer
     Friend WithEvents ctlDefinition As DDItemView
     Friend WithEvents TreeNodeImageList As ImageList
     Friend WithEvents ctlCatView As CategoryView
-    Friend WithEvents ctlReader As DDReader
+    Friend WithEvents ctlReader As DDItemReader
     Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
     Friend WithEvents mnuAddCategory As ToolStripMenuItem
 End Class

@@ -145,5 +145,47 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property Add_icon() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("Add_icon", resourceCulture), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property C() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("C", resourceCulture), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property P() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("P", resourceCulture), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property refresh() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("refresh", resourceCulture), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property search() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("search", resourceCulture), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property T() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("T", resourceCulture), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property to_excel() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("to_excel", resourceCulture), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
     End Module
 End Namespace
