@@ -4,6 +4,7 @@
 ''' </summary>
 Public Class RestorePatientDataDialog
     Private _patientList As DataTable
+    Private ReadOnly _patientIDs As New List(Of Integer)
     Private ReadOnly _selectedPatients As New List(Of Integer)
 
     Public Property PatientList As DataTable
@@ -13,10 +14,11 @@ Public Class RestorePatientDataDialog
         Set(value As DataTable)
             _patientList = value
             lstPatients.Items.Clear()
+            _patientIDs.Clear()
             If value Is Nothing Then Return
             For Each row As DataRow In value.Rows
-                lstPatients.Items.Add(New ItemWithID(CInt(row("PatientID")),
-                    String.Format("{0}  {1}  {2}", row("FileNo"), row("PatientAbbrev"), row("FullName"))))
+                _patientIDs.Add(CInt(row("PatientID")))
+                lstPatients.Items.Add(String.Format("{0}  {1}  {2}", row("FileNo"), row("PatientAbbrev"), row("FullName")))
             Next
         End Set
     End Property
@@ -35,8 +37,8 @@ Public Class RestorePatientDataDialog
 
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
         _selectedPatients.Clear()
-        For Each item As ItemWithID In lstPatients.CheckedItems
-            _selectedPatients.Add(item.ID)
+        For Each index As Integer In lstPatients.CheckedIndices
+            _selectedPatients.Add(_patientIDs(index))
         Next
         Me.DialogResult = DialogResult.OK
         Me.Close()

@@ -25,6 +25,8 @@ Public Class DataForm
 
         MyBase.OpenForm(patientInfo, formInfo, userInfo, formSettings, mutations, formData, connectionString)
 
+        ' Modifications are applied once the pages have loaded their elements (below).
+        Dim modifications As New List(Of System.Xml.XmlNode)
         Me.SuspendLayout()
         Try
             If formSettings.Length > 0 Then
@@ -42,7 +44,7 @@ Public Class DataForm
 
                     For Each xNode As System.Xml.XmlNode In xSettings.ChildNodes
                         If String.Compare(xNode.Name, "Modification", True) = 0 Then
-                            ModifyPage(xNode)
+                            modifications.Add(xNode)
                         End If
                     Next
 
@@ -63,6 +65,9 @@ Public Class DataForm
             If TypeOf ctl Is SeldaRel.PageBase Then
                 DirectCast(ctl, SeldaRel.PageBase).LoadPageSetting(g_ConnectionString)
             End If
+        Next
+        For Each xNode As System.Xml.XmlNode In modifications
+            ModifyPage(xNode)
         Next
 
         MyBase.ParseData()

@@ -347,6 +347,7 @@ Partial Class MedicationPage
         Me.dgvMedsTrials.AutoGenerateColumns = False
         Me.dgvMedsTrials.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgvMedsTrials.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn8, Me.DataGridViewTextBoxColumn9, Me.Units, Me.Frequency, Me.DrugRoute, Me.DataGridViewTextBoxColumn10, Me.DataGridViewTextBoxColumn11, Me.DataGridViewTextBoxColumn12})
+        Me.dgvMedsTrials.ContextMenuStrip = Me.cmsTrials
         Me.dgvMedsTrials.DataSource = Me.MedsHistoryBindingSource
         Me.dgvMedsTrials.Location = New System.Drawing.Point(85, 517)
         Me.dgvMedsTrials.Name = "dgvMedsTrials"
@@ -378,6 +379,7 @@ Partial Class MedicationPage
         Me.dgvDoseChange.AutoGenerateColumns = False
         Me.dgvDoseChange.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgvDoseChange.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn13, Me.DataGridViewTextBoxColumn14, Me.DataGridViewTextBoxColumn15, Me.DataGridViewTextBoxColumn16, Me.DataGridViewTextBoxColumn17})
+        Me.dgvDoseChange.ContextMenuStrip = Me.cmdDoseChange
         Me.dgvDoseChange.DataSource = Me.DosageChangesBindingSource
         Me.dgvDoseChange.Location = New System.Drawing.Point(85, 759)
         Me.dgvDoseChange.Name = "dgvDoseChange"

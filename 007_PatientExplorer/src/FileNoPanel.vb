@@ -82,7 +82,7 @@ Public Class FileNoPanel
         Me.ApprovalRadioButton.Enabled = False
         Me.SalesRadioButton.Enabled = False
 
-        Dim institutionId As Integer = g_UserInfo.HomeInstitutionCode
+        Dim institutionId As Integer = CInt(Val(g_UserInfo.HomeInstitutionCode))
         Me.HospitalNameLabel.Text = g_UserInfo.HomeInstitutionName
         Dim cn As New SqlConnection(g_ConnectionString)
         Try

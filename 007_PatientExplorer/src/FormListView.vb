@@ -1,5 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.IO
+Imports PtDataAdaptor
 
 Friend Class FormListView
     Public Event FolderDoubleClick As EventHandler(Of ItemOpenEventArgs)

@@ -19,6 +19,7 @@ Friend Class FormPropertyDialog
             Me.FormPropertiesTableAdapter.Connection = New System.Data.SqlClient.SqlConnection(g_ConnectionString)
             Me.FormPropertiesTableAdapter.Fill(Me.FormPropertyDataSet.FormProperties, FormID)
 
+            Me.FormHistoryTableAdapter.Connection = Me.FormPropertiesTableAdapter.Connection
             Me.FormHistoryTableAdapter.Fill(Me.FormPropertyDataSet.FormHistory, FormID)
 
         Catch ex As Exception

@@ -1,5 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.Windows.Forms
+Imports PtDataAdaptor
 
 Public Class PatientNode
     Inherits TreeNode

@@ -736,6 +736,8 @@ Public Class PTDemographics
                 Else
                     cmd.Parameters.Add(New SqlParameter("@Identifier", DBNull.Value))
                 End If
+                ' The identifier search (SearchPatientByIdentifier) looks it up in this encrypted form.
+                cmd.Parameters.Add(New SqlParameter("@IdentifierKey", If(Me.Identifier.Length > 9, CObj(New CSEncrypt(SALTKEY).EncryptData(Me.Identifier)), DBNull.Value)))
 
                 cmd.Parameters.Add(New SqlParameter("@GUID", Me.GUID))
                 cmd.Parameters.Add(New SqlParameter("@FileNo", Me.FileNo))

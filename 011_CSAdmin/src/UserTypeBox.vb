@@ -10,7 +10,7 @@ Friend Class UserTypeBox
     Private _userType As UID.UserTypes = UID.UserTypes.All
 
     Public Sub New()
-        FillChoices()
+        FillChoices(SelectedID)
     End Sub
 
     Public Property UserType As UID.UserTypes
@@ -19,7 +19,7 @@ Friend Class UserTypeBox
         End Get
         Set(value As UID.UserTypes)
             _userType = value
-            FillChoices()
+            FillChoices(SelectedID)
         End Set
     End Property
 
@@ -28,12 +28,11 @@ Friend Class UserTypeBox
             Return CType(SelectedID, UID.UserTypes)
         End Get
         Set(value As UID.UserTypes)
-            SelectedID = value
+            FillChoices(value)
         End Set
     End Property
 
-    Private Sub FillChoices()
-        Dim current As Integer = SelectedID
+    Private Sub FillChoices(current As Integer)
         Items.Clear()
         AddEnumChoices(GetType(UID.UserTypes), Function(type) type <= _userType OrElse type = current)
         SelectedID = current

@@ -54,8 +54,7 @@ CREATE OR REPLACE PROCEDURE cssp_GetAccessibleHospitals(UserID INT)
 BEGIN
     SELECT i.InstitutionID, i.InstitutionName
     FROM Institution i
-    WHERE i.RowIsActive AND (i.InstitutionID IN (SELECT ui.InstitutionID FROM UserInstitution ui WHERE ui.UserID = UserID)
-        OR i.InstitutionID = (SELECT u.HomeInstitutionID FROM SystemUser u WHERE u.UserID = UserID))
+    WHERE i.RowIsActive AND i.InstitutionID IN (SELECT ui.InstitutionID FROM UserInstitution ui WHERE ui.UserID = UserID)
     ORDER BY i.InstitutionName;
 END$$
 
