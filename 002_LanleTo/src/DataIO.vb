@@ -234,7 +234,7 @@ Public Class DataIO
 
                         ' PatientId is reset inside, so 0 here means no match, or a failed lookup.
                         FindMatchedPatient(dr("PatientAbbrev").ToString(), dr("FileNo").ToString(), dr("Sex").ToString(), bd)
-                        If PatientId = 0 Then
+                        If Me.PatientId = 0 Then
                             'if not found, add the patient
                             AddPatient(dr)
                         Else
@@ -244,7 +244,7 @@ Public Class DataIO
 
                         ' If adding the patient failed, PatientId stays 0 and no cases are
                         ' imported.
-                        If PatientId > 0 Then
+                        If Me.PatientId > 0 Then
                             Dim casetable As DataTable = ds.Tables("PT_Case")
                             Dim formtable As DataTable = ds.Tables("PT_Form")
                             For Each drow As DataRow In casetable.Rows
