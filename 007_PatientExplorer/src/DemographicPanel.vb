@@ -390,7 +390,7 @@ Friend Class DemographicPanel
                 Dim r = New Regex("^[0-9]{4}$")
                 Return r.IsMatch(value)
             Else
-                Dim r = New Regex("^[A-Z]+[0-9]{7}$")
+                Dim r = New Regex("^[A-Z]*[0-9]{7}$")
                 Return r.IsMatch(value)
             End If
 

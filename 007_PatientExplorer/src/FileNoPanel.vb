@@ -226,9 +226,11 @@ Public Class FileNoPanel
 
     Private Sub SalesRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles SalesRadioButton.CheckedChanged
         If SalesRadioButton.Checked Then
-            ' This does not set _caseTypeID, so CaseTypeID keeps the value last set by a radio
-            ' button inside Panel1.
+            ' The case type is the one of the radio button checked inside Panel1.
             Panel1.Visible = True
+            For Each rb As RadioButton In Panel1.Controls.OfType(Of RadioButton)()
+                If rb.Checked Then _caseTypeID = CInt(rb.Tag)
+            Next
             FireSelectedValueChanged()
         End If
     End Sub

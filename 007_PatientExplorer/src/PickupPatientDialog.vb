@@ -70,9 +70,9 @@ Friend Class PickupPatientDialog
         'PTDemographicsDataGridView
         '
         Me.PTDemographicsDataGridView.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn1, Me.DataGridViewTextBoxColumn2, Me.DataGridViewTextBoxColumn3, Me.DataGridViewTextBoxColumn4, Me.DataGridViewTextBoxColumn12})
-        Me.PTDemographicsDataGridView.DataSource = Me.PTDemographicsBindingSource
-
         CType(Me.PTDemographicsBindingSource, System.ComponentModel.ISupportInitialize).EndInit()
+        ' Bound after EndInit: Mono leaves the cells blank when the grid binds during the init.
+        Me.PTDemographicsDataGridView.DataSource = Me.PTDemographicsBindingSource
 
         Me.ResumeLayout()
 

@@ -30,7 +30,7 @@ Public Class UID
         CC = 2
         SiteAdmin = 3
         Tier2DM = 3
-        Admin = 3
+        Admin = 255
         Administrators = 3
         PersonalAdmin = 3
         SystemAdmin = 255

@@ -297,7 +297,7 @@ Partial Class PersonDialog
         'RowIsActiveCheckBox
         '
         resources.ApplyResources(Me.RowIsActiveCheckBox, "RowIsActiveCheckBox")
-        Me.RowIsActiveCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("CheckState", Me.ATPersonBindingSource, "RowIsActive", True))
+        Me.RowIsActiveCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.ATPersonBindingSource, "RowIsActive", True))
         Me.RowIsActiveCheckBox.Name = "RowIsActiveCheckBox"
         Me.RowIsActiveCheckBox.UseVisualStyleBackColor = True
         '

@@ -32,6 +32,8 @@ Public Class ReportListPanel
         g_HomeInstitutionID = homeInstitutionID
         g_HomeInstitutionAbbrev = homeInstitutionAbbrev
         g_PatientAccessLevel = patientAccessLevel
+        ' Mono lays a ToolStripTextBox out at width 0 unless its box has a minimum width.
+        txtSearch.TextBox.MinimumSize = New Size(100, 0)
 
         PopulateReportCategories()
 

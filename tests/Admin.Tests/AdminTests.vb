@@ -129,6 +129,7 @@ Public Class AdminTests
 
                     dialog = Open("PersonDialog", "PersonID", id)
                     Assert.Equal(lastName & ", A.", CType(Member(dialog, "ShortDisplayNameTextBox"), TextBox).Text)
+                    Assert.True(CType(Member(dialog, "RowIsActiveCheckBox"), CheckBox).Checked)
                     Dim email = CType(Member(dialog, "EMailTextBox"), TextBox)
                     email.Text = "ann@example.org"
                     email.DataBindings(0).WriteValue()

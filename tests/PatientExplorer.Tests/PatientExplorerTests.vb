@@ -23,6 +23,7 @@ Public Class PatientExplorerTests
     <InlineData("1234", True)>
     <InlineData("S0070042", True)>
     <InlineData("TAV0070042", True)>
+    <InlineData("0070042", True)>
     <InlineData("12345", False)>
     <InlineData("s0070042", False)>
     <InlineData("S007004", False)>
@@ -48,7 +49,7 @@ Public Class PatientExplorerTests
     <Fact>
     Public Sub OnlyAdminsGetTheStudyMenuAndThePatientDelete()
         Using view As New PatientView()
-            view.UserInfo = User(UID.UserTypes.SiteAdmin, UID.AccessLevels.Hospital, 2)
+            view.UserInfo = User(UID.UserTypes.SystemAdmin, UID.AccessLevels.Hospital, 2)
             Assert.Equal(2, g_HomeInstitutionID)
             Assert.True(view.AddStudyToolStripMenuItem.Available)
             Assert.True(view.TransferStudyToToolStripMenuItem.Available)
@@ -70,7 +71,7 @@ Public Class PatientExplorerTests
             .UserCaseAccessPermission = PTFormAdaptor.CaseAccessPermissions.FullControl}
         g_HomeInstitutionID = 2
 
-        g_UserInfo = New UID(User(UID.UserTypes.SiteAdmin, UID.AccessLevels.AccessGroup, 2))
+        g_UserInfo = New UID(User(UID.UserTypes.SystemAdmin, UID.AccessLevels.AccessGroup, 2))
         Assert.True(study.CanCloseCase() And study.CanLockDocs() And closed.CanReopenCase())
         Assert.False(closed.CanCloseCase() Or study.CanReopenCase() Or closed.CanLockDocs())
 
