@@ -27,6 +27,8 @@ Public Class DataFormWindow
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        ' F2 (PageBase_KeyUp) must reach the window whichever control has the focus.
+        Me.KeyPreview = True
 
         g_UserInfo = New PtDataAdaptor.UID()
         g_FormInfo = New FormInfoDataGroup("")

@@ -35,10 +35,8 @@ Public Class MedicationForm
 
         CType(Module1.g_PatientInfo, SDataGroup).LoadXML(PatientInfo)
 
-        ' FormData must not be Nothing. An empty string leaves the control's data as it is.
-        If FormData.Length > 0 Then
-            Me.ctlMeds.FormData = FormData
-        End If
+        ' FormData must not be Nothing. Opened again here, after the globals above, even when empty.
+        Me.ctlMeds.FormData = FormData
 
         Me.ctlMeds.ReadOnly = Module1.g_FormInfo.FormReadOnly
 

@@ -3,7 +3,7 @@ Imports DalviZo
 Module Module1
     Friend g_PatientInfo As PatientInfoDataGroup
     Friend g_FormInfo As FormInfoDataGroup
-    Friend g_UserInfo As PtDataAdaptor.UID
+    Friend g_UserInfo As New PtDataAdaptor.UID()
     ''' <summary>
     ''' Read when StopReason loads its reason lookup list; set beforehand.
     ''' </summary>

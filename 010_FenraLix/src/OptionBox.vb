@@ -212,6 +212,14 @@ Public Class OptionBox
         Invalidate()
     End Sub
 
+    ''' <summary>
+    ''' Under Mono with no window manager, hiding the popup after a pick raises no Deactivate, so a
+    ''' hidden popup with a new value ends the pick too.
+    ''' </summary>
+    Private Sub PopupForm_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PopupForm.VisibleChanged
+        If Not PopupForm.Visible AndAlso PopupForm.SelectedValue <> _text Then PopupForm_Deactivate(sender, e)
+    End Sub
+
     Private Sub OptionBox_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
         Invalidate()
     End Sub

@@ -437,7 +437,8 @@ Public Class DDItemReader
 
             g.Dispose()
 
-            Me.Height = y
+            ' A reader docked to fill keeps its host's height: setting it there resizes it again, endlessly.
+            If Me.Dock <> DockStyle.Fill Then Me.Height = y
 
             Me.Invalidate()
 
@@ -601,7 +602,8 @@ Public Class DDItemReader
 
     Private Sub DDItemReader_Resize(sender As Object, e As EventArgs) Handles Me.Resize
 
-        LayoutElements()
+        ' Not before the window exists: CreateGraphics would make it outside its host (Mono keeps it there).
+        If IsHandleCreated Then LayoutElements()
 
     End Sub
 

@@ -119,6 +119,7 @@ Partial Class DataDictionaryViewer
         '
         Me.txtSearch.Name = "txtSearch"
         Me.txtSearch.Size = New System.Drawing.Size(132, 27)
+        Me.txtSearch.TextBox.MinimumSize = New System.Drawing.Size(132, 0)
         '
         'tsbtnSearch
         '

@@ -127,9 +127,10 @@ END$$
 
 -- ---- an item: edit ----
 
+-- The item editor lists top-level categories only, so the item's top-level one (L1CatID) stands as its CategoryID.
 CREATE OR REPLACE PROCEDURE usp_GetDDItemDefinition(ID INT)
 BEGIN
-    SELECT i.ID, i.Name, i.ControlName, i.DataField, i.`Desc`, i.CCode, i.ICD10, i.CategoryID, i.DBTable, i.DBColumn, i.Definition,
+    SELECT i.ID, i.Name, i.ControlName, i.DataField, i.`Desc`, i.CCode, i.ICD10, IFNULL(i.L1CatID, i.CategoryID) AS CategoryID, i.DBTable, i.DBColumn, i.Definition,
            i.`MinValue`, i.`MaxValue`, i.MaxLength, i.NormalValueRange, i.Units, i.BusinessRules, i.Comments, i.Format, i.Caption,
            i.CaptionZh, i.ValuesZh, i.CatAbbrev, i.L1CatID, i.DataType AS DataTypeID, i.ValueSelections
     FROM DDItem i WHERE i.ID = ID;

@@ -140,9 +140,6 @@ Public Class FenraLixTests
             Assert.Equal("Beta", choice.Controls("Option1").Text)
             CType(choice.Controls("Option1"), CheckBox).Checked = True
             Assert.False(popup.Visible)
-            ' Xvfb has no window manager, so the system does not deactivate the hidden popup; the
-            ' test raises what it would.
-            Raise(popup, "OnDeactivate", EventArgs.Empty)
             Assert.Equal("B", box.Value)
             Assert.Equal(1, changed)
             Assert.True(popup.IsDisposed)
