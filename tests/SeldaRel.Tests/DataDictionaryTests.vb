@@ -15,6 +15,10 @@ Public Class DataDictionaryTests
     Private Const ConnectionString As String = "Data Source=127.0.0.1;User ID=sa;Password=sa;Connect Timeout=5;Initial Catalog=seldarel_tests"
 
     Shared Sub New()
+        Using cn As New SqlConnection(ConnectionString.Replace("seldarel_tests", "")), cmd As New SqlCommand("CREATE DATABASE IF NOT EXISTS seldarel_tests", cn)
+            cn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
         For Each statement As String In {
             "CREATE OR REPLACE TABLE DDCategories (CategoryID int, `Desc` varchar(50), CatAbbrev varchar(5), NextID int)",
             "INSERT INTO DDCategories VALUES (1, 'Vitals', 'V', 7004), (2, 'Labs', 'L', 100)",
