@@ -728,7 +728,8 @@ Public Class DataFormWindow
         ' with the program associated with .xml. The file is left in place afterwards.
         Dim tempFile As String = Path.GetTempPath() & Guid.NewGuid().ToString() & ".xml"
         Me._dataForm.Save(tempFile)
-        Process.Start(tempFile)
+        ' Mono does not hand a document to xdg-open by itself.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", """" & tempFile & """") Else Process.Start(tempFile)
     End Sub
 
     Private Sub tsBtnCancel_Click(sender As Object, e As EventArgs) Handles tsbtnCancel.Click

@@ -133,7 +133,8 @@ Public Class DownloadDialog
           If Not IsDBNull(reader("DocBody")) Then
             Dim docBody() As Byte = CType(reader("DocBody"), Byte())
             File.WriteAllBytes(Me._targetFile, docBody)
-            Process.Start(_targetFile)
+            ' Mono does not hand a document to xdg-open by itself.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", """" & _targetFile & """") Else Process.Start(_targetFile)
             AddUpdateDocRecord()
             _result = True
           End If
@@ -238,7 +239,8 @@ Public Class DownloadDialog
     If ActionType = ActionTypes.Download Then
       If GetDocumentInfo() Then
         If IsTargetFileExists() Then
-          Process.Start(_targetFile)
+          ' Mono does not hand a document to xdg-open by itself.
+          If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", """" & _targetFile & """") Else Process.Start(_targetFile)
           _result = True
           Me.Close()
           Return

@@ -765,7 +765,8 @@ Public Class SQLReportViewForm
             If dlg.ShowDialog() = DialogResult.OK Then
                 DataGridViewToCSV(DataGridView1, dlg.FileName)
                 ' Opens the file with the program associated with .csv.
-                Process.Start(dlg.FileName)
+                ' Mono does not hand a document to xdg-open by itself.
+                If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", """" & dlg.FileName & """") Else Process.Start(dlg.FileName)
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Failed to export the data")
