@@ -30,6 +30,8 @@ Public Class MyPatientsForm
     End Property
 
     Private Sub MyPatientForm_Load(sender As Object, e As EventArgs) Handles Me.Load
+        ' Mono lays a ToolStripTextBox out at width 0 unless its box has a minimum width.
+        SearchToolStripTextBox.TextBox.MinimumSize = New Size(100, 0)
         Using conn As New SqlConnection(g_ConnectionString)
             Using cmd As New SqlCommand("usp_GetMyPatientList", conn)
                 cmd.CommandType = CommandType.StoredProcedure
