@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# Starts the program: MariaDB and the SQL Server stand-in (db/start.sh), then LanleTo under Mono
+# Starts the program: MariaDB and the stand-ins (db/start.sh), then LanleTo under Mono
 # (under Xvfb where there is no display).
 set -euo pipefail
 cd "$(dirname "$0")"

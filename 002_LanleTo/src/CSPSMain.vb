@@ -989,6 +989,9 @@ Public Class CSPSMain
         dlg.HomeInstitutionID = g_Security.HomeInstitutionID
         If dlg.ShowDialog() = DialogResult.OK Then
             g_Security.ChangeHomeInstitution(dlg.SelectedInstitutionID, dlg.SelectedInstitutionName, g_ConnectionString)
+            g_InstitutionID = g_Security.HomeInstitutionID
+            g_HomeInstitution = g_Security.HomeInstitutionName
+            Me.ctlQAViewer.UserInfo = g_Security.ToString
             Me.ctlReports.InstitutionID = g_Security.HomeInstitutionID
             Me.ctlToolsPanel.InstitutionID = g_Security.HomeInstitutionID
             Me.ctlPatientView.UserInfo = g_Security.ToString()
@@ -1098,7 +1101,8 @@ Public Class CSPSMain
     End Sub
 
     Private Sub mnuAFibWeb_Click(sender As Object, e As EventArgs) Handles mnuAFibWeb.Click
-        Process.Start("https://www.vendor.example/help/default.html")
+        ' Mono does not hand an address to xdg-open by itself.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", "https://www.vendor.example/help/default.html") Else Process.Start("https://www.vendor.example/help/default.html")
     End Sub
 
     Private Sub UpdateTimer_Tick(ByVal sender As Object, ByVal e As EventArgs)

@@ -256,8 +256,6 @@ Public Class DataIO
                                     Else
                                         ImportACase(drow, formtable)
                                     End If
-                                    ' Only the first matching case of this patient is imported.
-                                    Exit For
                                 End If
                             Next
                         End If

@@ -286,7 +286,10 @@ Public Class EventLogFilter
                 cboSource.SelectedIndex = objDS.Source
                 cboAccessType.SelectedIndex = objDS.AccessType
 
-                txtPatientID.Text = objDS.PersonID
+                ' The user box takes the numeric text as the person's ID when it validates.
+                txtUserID.Reset()
+                txtUserID.Text = objDS.PersonID
+                Me.ValidateChildren()
                 txtPatientID.Text = objDS.PatientID
                 txtEntityID.Text = objDS.EntityID
 
@@ -317,7 +320,7 @@ Public Class EventLogFilter
                 objDS.Source = cboSource.SelectedIndex
                 objDS.AccessType = cboAccessType.SelectedIndex
 
-                objDS.PersonID = txtPatientID.Text
+                objDS.PersonID = txtUserID.PersonID
                 objDS.PatientID = txtPatientID.Text
                 objDS.EntityID = txtEntityID.Text
 

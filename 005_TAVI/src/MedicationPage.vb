@@ -269,6 +269,7 @@ Public Class MedicationPage
                             dr("Dosage") = dlg.Dosage
                             dr("Units") = dlg.Units
                             dr("Frequency") = dlg.Frequency
+                            dr("DrugRoute") = dlg.Route
                             dgvCurrentMeds.Refresh()
                         End If
                     End If
@@ -471,6 +472,7 @@ Public Class MedicationPage
                 dr("StartDate") = dlg.StartDate
                 dr("StopDate") = dlg.StopDate
                 dr("ReasonForStop") = dlg.ReasonForStop
+                dr("Dosage") = dlg.Dosage
                 _formData.MedsHistory.Rows.Add(dr)
                 dgvMedsTrials.Refresh()
                 AddEventLog(MedsObjects.MedsTrials, MedItem.OperateTypes.Add, dlg.DrugName, String.Format("Administered between {0} and {1}", dlg.StartDate, dlg.StopDate))

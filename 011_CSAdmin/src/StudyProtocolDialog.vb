@@ -1,8 +1,7 @@
 Public Class StudyProtocolDialog
 
     ''' <summary>
-    ''' Only name or code edits set this, so changing just the country leaves it False and OK saves
-    ''' nothing.
+    ''' Name, code or country edits set this. OK saves only when it is True.
     ''' </summary>
     Private _changed As Boolean
     Public Property StudyProtocolID As Integer
@@ -149,7 +148,7 @@ Public Class StudyProtocolDialog
         End Try
     End Sub
 
-    Private Sub NameTextBox_TextChanged(sender As Object, e As EventArgs) Handles NameTextBox.TextChanged, CodeTextBox.TextChanged
+    Private Sub NameTextBox_TextChanged(sender As Object, e As EventArgs) Handles NameTextBox.TextChanged, CodeTextBox.TextChanged, cboCountry.SelectedIndexChanged
         _changed = True
         EnableOKButton()
     End Sub

@@ -661,11 +661,10 @@ Public Class DDItemView
         End If
         If box.SelectedIndex <> index Then
             box.SelectedIndex = index
-            ' An editable combo can keep typed text at index -1, so the text is cleared here.
-            If index = -1 And box.Text.Length > 0 Then
-                box.Text = String.Empty
-            End If
-
+        End If
+        ' An editable combo can keep typed text at index -1, so the text is cleared here.
+        If index = -1 And box.Text.Length > 0 Then
+            box.Text = String.Empty
         End If
     End Sub
 

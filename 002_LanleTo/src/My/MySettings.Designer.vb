@@ -187,7 +187,7 @@ Namespace My
 
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1/")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8089/")>  _
         Public ReadOnly Property ExternalIpUrl() As String
             Get
                 Return CType(Me("ExternalIpUrl"),String)
