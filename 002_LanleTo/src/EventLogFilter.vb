@@ -53,9 +53,10 @@ Public Class EventLogFilter
             _connectionString = connectionString
             txtUserID.ConnectionString = connectionString
             PopulateControls()
-            BuildSearchCondition()
             _init = False
         End If
+        ' Built on every Open, so a home-institution switch applies when the view is shown again.
+        BuildSearchCondition()
     End Sub
 
     Private Sub PopulateControls()

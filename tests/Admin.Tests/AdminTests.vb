@@ -119,8 +119,9 @@ Public Class AdminTests
         Dim lastName = "Test" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Quietly(Sub()
                     Dim dialog = Open("PersonDialog", "PersonID", -1)
-                    CType(Member(dialog, "PersonLastNameTextBox"), TextBox).Text = lastName
                     CType(Member(dialog, "PersonFirstNameTextBox"), TextBox).Text = "Ann"
+                    Assert.False(CType(Member(dialog, "btnOK"), Button).Enabled, "a person needs a last name")
+                    CType(Member(dialog, "PersonLastNameTextBox"), TextBox).Text = lastName
                     OK(dialog)
                     Dim id = RowID("C00", lastName & ", Ann")
                     Assert.True(id > 1000)
@@ -226,7 +227,6 @@ Public Class AdminTests
                         dialog = Open("StudyProtocolDialog", "StudyProtocolID", id)
                         Assert.Equal(code, CType(Member(dialog, "CodeTextBox"), TextBox).Text)
                         CType(Member(dialog, "cboCountry"), ComboBox).Text = "Canada"
-                        CType(Member(dialog, "NameTextBox"), TextBox).Text = "Protocol " & code & " v2"
                         OK(dialog, "OK_Button")
                         Assert.Equal("Canada", Rows("B00").Single(Function(r) CInt(r("ID")) = id)("CountryName"))
                     End Sub)

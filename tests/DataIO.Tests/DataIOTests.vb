@@ -158,6 +158,8 @@ Public Class DataIOTests
     <Fact>
     Public Sub BackupOfAllPatientsRestoresThePatientChosenInTheDialog()
         Dim chosen = AddPatient(Source, "BK1")
+        ' A second case: the restore brings back every case of the chosen patient.
+        Exec(Source, "INSERT INTO PTCase (PatientID, CaseTypeID, InstitutionID, StartDate, FAS, CaseProperties, GUID) VALUES (@p0, 1, 1, '2026-06-01', TRUE, '<Properties/>', UUID())", chosen)
         AddPatient(Source, "BK2")
 
         ' Tools > Backup (CSPSMain.BackupMenuItem_Click).

@@ -56,6 +56,8 @@ Public Class LanleToTests
         End Using
 
         Assert.Equal(3, logons)
+        ' Only the two refusals: the failed logon's external address comes from the stand-in (stubs/ExternalIp).
+        Assert.Equal(2, messages.Count)
         Assert.Contains(messages, Function(m) m.Contains("The user name or password is wrong."))
         Assert.Contains(messages, Function(m) m.Contains("Please enter your user name and password."))
         Assert.Equal(before + 1, FailedLogons())

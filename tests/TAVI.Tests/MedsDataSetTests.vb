@@ -56,12 +56,13 @@ Public Class MedsDataSetTests
         page.dgvCurrentMeds.CurrentCell = page.dgvCurrentMeds.Rows(0).Cells(1)
         Answer(Of ChangeDosageDialog)(host, AddressOf page.mnuChange.PerformClick,
             Sub(d)
-                d.Dosage = "2.5" : d.ReasonForChange = "INR high" : d.ChangeDate = "01-Dec-2026"
+                d.Dosage = "2.5" : d.Route = "IV" : d.ReasonForChange = "INR high" : d.ChangeDate = "01-Dec-2026"
             End Sub)
         Dim change As DataRow = Assert.Single(meds.DosageChanges.Rows)
         Assert.Equal("5mg, daily, PO", change("OrignalDose"))
-        Assert.Equal("2.5mg, daily, PO", change("NewDose"))
+        Assert.Equal("2.5mg, daily, IV", change("NewDose"))
         Assert.Equal("2.5", meds.CurrentMedication.Rows(0)("Dosage"))
+        Assert.Equal("IV", meds.CurrentMedication.Rows(0)("DrugRoute"))
 
         page.dgvCurrentMeds.CurrentCell = page.dgvCurrentMeds.Rows(0).Cells(1)
         Answer(Of StopDrugDialog)(host, AddressOf page.mnuStop.PerformClick,
@@ -88,6 +89,13 @@ Public Class MedsDataSetTests
         Assert.True(page.SaveFormData())
         Assert.Equal(formID, g_FormInfo.FormID)
         Assert.Contains("<Dosage>100</Dosage>", ReadSavedForm(formID))
+
+        ' A history row added from the history grid keeps the dosage typed into the dialog.
+        Answer(Of StopDrugDialog)(host, AddressOf page.mnuTrialAdd.PerformClick,
+            Sub(d)
+                d.DrugName = "Digoxin" : d.Dosage = "0.25mg daily" : d.ReasonForStop = "Nausea"
+            End Sub)
+        Assert.Equal("0.25mg daily", meds.MedsHistory.Rows(1)("Dosage"))
         host.Close()
     End Sub
 
