@@ -62,4 +62,41 @@ Public Class LanleToTests
         Assert.Contains(messages, Function(m) m.Contains("Please enter your user name and password."))
         Assert.Equal(before + 1, FailedLogons())
     End Sub
+
+    ''' <summary>Runs click and answers the file dialog it opens (Mono's) with path, typed into its file name box.</summary>
+    Private Shared Sub WithFile(path As String, click As Action)
+        Using t As New Timer With {.Interval = 100}
+            AddHandler t.Tick,
+                Sub()
+                    For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible).ToArray()
+                        f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                        f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                    Next
+                End Sub
+            t.Start()
+            click()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavedEventLogFilterComesBackWithItsUserBeforeTheSearch()
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
+        Dim filter As New LanleTo.EventLogFilter With {.Dock = DockStyle.Fill}
+        Using host As New Form()
+            host.Controls.Add(filter)
+            host.Show()
+            filter.Open(Prod)
+            Dim user = CType(filter.Controls.Find("txtUserID", True)(0), TextBox)
+            Dim strip = CType(filter.Controls.Find("ToolStrip1", True)(0), ToolStrip)
+            user.Text = "1"
+            filter.ValidateChildren()
+            WithFile(file, Sub() strip.Items("tbtnSave").PerformClick())
+            strip.Items("tbtnReset").PerformClick()
+            Assert.DoesNotContain("[PersonID]", filter.SearchCondition)
+            WithFile(file, Sub() strip.Items("tbtnLoad").PerformClick())
+            Assert.Equal("1", user.Text)
+            Assert.Contains("[PersonID]=1", filter.SearchCondition)
+        End Using
+        IO.File.Delete(file)
+    End Sub
 End Class
