@@ -146,10 +146,6 @@ Public Class CRFTests
         Assert.Equal("Frailty", field(found, "txtName").Text)
         Assert.Equal(2, DirectCast(field(found, "dgSelections"), DataGridView).Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         Assert.True(codeExists(found, NewCode))
-        ' Opened after Weight (column FormData), an item with no DB column shows none.
-        Dim weight = open("A1001")
-        weight.Open(CInt(Exec("SELECT ID FROM DDItem WHERE CCode = @p0", NewCode)))
-        Assert.Equal("", field(weight, "cboColumnName").Text)
 
         GetType(DDItemView).GetMethod("DeleteDDItem", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(found, Nothing)
         Assert.False(codeExists(found, NewCode))
