@@ -353,6 +353,7 @@ Public Class DDItemView
     ''' </summary>
     Private Sub Clear()
         txtElementName.Text = String.Empty
+        cboColumnName.SelectedIndex = -1
         cboColumnName.Text = String.Empty
         txtName.Text = String.Empty
         txtDesc.Text = String.Empty

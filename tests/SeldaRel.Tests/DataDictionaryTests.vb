@@ -41,6 +41,10 @@ Public Class DataDictionaryTests
             "CREATE OR REPLACE PROCEDURE usp_UpdateDDCategoryNextID(Cat varchar(5), NewID float) UPDATE DDCategories SET NextID = NewID WHERE CatAbbrev = Cat",
             "CREATE OR REPLACE PROCEDURE usp_SearchDDItemsByCCode(SearchFor varchar(50)) SELECT ID, CCode, Name FROM DDItems WHERE CCode = SearchFor",
             "CREATE OR REPLACE PROCEDURE usp_SearchDataDictionary(SearchFor varchar(50)) SELECT ID, CCode, Name FROM DDItems WHERE Name LIKE SearchFor ORDER BY ID",
+            "CREATE OR REPLACE PROCEDURE usp_GetDDItemDefinition(ID int) SELECT d.ID, Name, '' AS ControlName, Name AS DataField, '' AS `Desc`, CCode, '' AS ICD10, CategoryID, " &
+                "'Vitals' AS DBTable, 'Weight' AS DBColumn, '' AS Definition, '' AS `MinValue`, '' AS `MaxValue`, 0 AS MaxLength, '' AS NormalValueRange, '' AS Units, " &
+                "'' AS BusinessRules, '' AS Comments, '' AS Format, '' AS Caption, '' AS CaptionZh, '' AS ValuesZh, 'V' AS CatAbbrev, CategoryID AS L1CatID, 1 AS DataTypeID FROM DDItems d WHERE d.ID = ID",
+            "CREATE OR REPLACE PROCEDURE usp_GetDDItemLookupsByItemID(ItemID int) SELECT '' AS ItemValue, '' AS `Desc`, '' AS ICD10, 0 AS SortOrder FROM DUAL WHERE 0",
             "CREATE OR REPLACE PROCEDURE usp_GetDDItemDefinitionRead(ID int) SELECT d.ID AS id, CCode, Name, 'Vitals' AS CatSubgroup, '' AS `Desc`, " &
                 "'' AS Definition, 'Numeric' AS DataType, 1 AS DataTypeID, '' AS `MinValue`, '' AS `MaxValue`, '' AS NormalValueRange, '' AS Comments FROM DDItems d WHERE d.ID = ID",
             "CREATE OR REPLACE PROCEDURE usp_GetDDItemPageLocation(ItemID int) SELECT 'Vitals' AS DataCategory, 'TAVI' AS StudyType, 'Baseline' AS FormName, 'Weight' AS DataFieldName FROM DUAL WHERE 0",
@@ -170,6 +174,8 @@ Public Class DataDictionaryTests
         Dim viewer As New DataDictionaryViewer With {.ConnectionString = ConnectionString, .EditLevel = DDItemView.EditLevels.AllRead}
         Using Host(viewer)
             viewer.ViewType = DataDictionaryViewer.ViewTypes.Category
+            Dim dd = Find(Of DDViewer)(viewer, "ctlDdViewer")
+            dd.OpenItem(7001)
             viewer.AddNewItem()
             Dim view = Find(Of DDItemView)(viewer, "ctlDefinition")
             Find(Of TextBox)(view, "txtName").Text = "Creatinine"
@@ -193,6 +199,9 @@ Public Class DataDictionaryTests
                 cn.Open()
                 Assert.Equal("Creatinine 2 101", cmd.ExecuteScalar())
             End Using
+            ' The next item on Weight's column shows it again after the blank new item.
+            dd.OpenItem(7003)
+            Assert.Equal("Weight", Find(Of ComboBox)(view, "cboColumnName").Text)
         End Using
     End Sub
 
