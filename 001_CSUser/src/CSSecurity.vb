@@ -293,7 +293,11 @@ Public Class CSSecurity
                     _uid.CanViewPatientID = CBool(rdr("CanViewPatientID").ToString)
                     _mustChangePwd = CBool(rdr("MustChangePwd"))
                     Results = LogonResults.Succeed
-
+                Else
+                    If _uid.UserID = LogonResults.WrongPassword OrElse _uid.UserID = LogonResults.AccountLocked Then
+                        Results = CType(_uid.UserID, LogonResults)
+                    End If
+                    _uid.UserID = 0
                 End If
 
             End If
@@ -579,6 +583,7 @@ Public Class CSSecurity
             cmd.Parameters.Add(New SqlParameter("@UserID", userID))
             cn.Open()
             Dim rdr As SqlDataReader = cmd.ExecuteReader()
+            _accessibleInstitutions.Clear()
             While rdr.Read
                 _accessibleInstitutions.Add(CStr(rdr("InstitutionName")), CInt(rdr("InstitutionID")))
             End While
