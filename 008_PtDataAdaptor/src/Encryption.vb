@@ -78,7 +78,12 @@ Public Class Encryption
             Using cryptoStream As New CryptoStream(stream, algorithm.CreateDecryptor, CryptoStreamMode.Read)
 
                 Dim cipherBytes As Byte() = New Byte(CInt(stream.Length - 1)) {}
-                Dim read As Integer = cryptoStream.Read(cipherBytes, 0, CInt(stream.Length))
+                Dim read As Integer = 0
+                Dim n As Integer = cryptoStream.Read(cipherBytes, read, cipherBytes.Length - read)
+                Do While n > 0
+                    read += n
+                    n = cryptoStream.Read(cipherBytes, read, cipherBytes.Length - read)
+                Loop
                 plainText = Encoding.Unicode.GetString(cipherBytes, 0, read)
 
             End Using
