@@ -12,8 +12,8 @@ Public Class CRFSync
     Private _sourceConnectionString As String
     Private _targetConnectionString As String
     ''' <summary>
-    ''' Each of these tables is replaced only by a successful fill; otherwise it keeps its last
-    ''' value.
+    ''' Each of these tables is cleared before its read, so it holds a value only after a
+    ''' successful fill.
     ''' </summary>
     Private _formTypes As DataTable
     Private _ddItems As DataTable
@@ -187,6 +187,7 @@ Public Class CRFSync
     ''' The connection string is passed in, although every caller here passes production.
     ''' </summary>
     Private Sub GetFormTypesByCRFType(crfID As Integer, sourceConnectionString As String)
+        _formTypes = Nothing
         Using connection = New SqlConnection(sourceConnectionString)
             Try
                 Dim cmd As New SqlCommand("usp_GetFormTypesByCRFType", connection) With {
@@ -346,12 +347,18 @@ Public Class CRFSync
     ''' changed.
     ''' </summary>
     Private Sub DownloadDataDictionary()
-        ' Cleaning runs before any read. If a read below fails, the matching Update skips a table
-        ' that is still Nothing, and that part of the working dictionary stays as cleaned.
-        CleanDictionary()
+        ' Every read runs before cleaning. If any read fails, cleaning and all updates are skipped,
+        ' so the working dictionary keeps its current rows.
+        _ddItems = Nothing
+        _ddLookups = Nothing
+        _pageLayouts = Nothing
         GetDDItems()
         GetDDLookups()
         GetPageLayouts()
+        If _ddItems Is Nothing OrElse _ddLookups Is Nothing OrElse _pageLayouts Is Nothing Then
+            Return
+        End If
+        CleanDictionary()
 
         ' Items are written before lookups and layouts, whose rows carry item IDs in ItemID and
         ' DDItemID.
@@ -648,6 +655,7 @@ Public Class CRFSync
     '' get form pages from the source database
 
     Private Sub GetFormPages(crfID As Integer)
+        _formPages = Nothing
         Using connection = New SqlConnection(_sourceConnectionString)
             Try
 
@@ -679,8 +687,8 @@ Public Class CRFSync
 
     Private Sub UpdateFormPages(crfID As Integer)
         ' Pages are re-added only when the delete succeeded, so a failed delete leaves the old set
-        ' in place. If _formPages is Nothing, the delete still runs and nothing is added.
-        If (ClearFormPagesOfCRF(crfID) AndAlso _formPages IsNot Nothing) Then
+        ' in place. If _formPages is Nothing, nothing is deleted or added.
+        If (_formPages IsNot Nothing AndAlso ClearFormPagesOfCRF(crfID)) Then
             For Each dr As DataRow In _formPages.Rows
                 ' These casts sit outside a Try. A DBNull in these columns throws up to Sync's
                 ' handler after the old pages were already deleted.
@@ -705,11 +713,12 @@ Public Class CRFSync
                     sqlCommand.ExecuteNonQuery()
 
                     ' This is reached only after ExecuteNonQuery returns. Any exception leaves the
-                    ' result False and is not shown to the user, unlike the other methods here.
+                    ' result False and is shown as a message, like the other methods here.
                     ClearFormPagesOfCRF = True
                 End Using
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             Finally
                 connection.Close()
             End Try
@@ -718,7 +727,7 @@ Public Class CRFSync
 
     Private Sub AddFormPage(formTypeID As Integer, pageID As Integer, sortOrder As Integer)
         Using connection = New SqlConnection(_targetConnectionString)
-            ' Errors here are swallowed without a message. A page that fails to insert is skipped
+            ' Errors here are shown as a message. A page that fails to insert is skipped
             ' and the caller's loop goes on.
             Try
                 Dim cmd As New SqlCommand("usp_AddFormPage", connection) With {
@@ -733,6 +742,7 @@ Public Class CRFSync
                     sqlCommand.ExecuteNonQuery()
                 End Using
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             Finally
                 connection.Close()
             End Try
