@@ -123,7 +123,7 @@ Public Class EventLog
             Else
                 cmdToExecute.Parameters("@InstitutionID").Value = institutionID
             End If
-            If eventData.Length = 0 Then
+            If String.IsNullOrEmpty(eventData) Then
                 cmdToExecute.Parameters("@EventData").Value = DBNull.Value
             Else
                 cmdToExecute.Parameters("@EventData").Value = eventData
