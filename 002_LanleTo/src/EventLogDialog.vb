@@ -98,6 +98,8 @@ Friend Class EventLogDialog
 
                 _formAdaptor.Open(_patientID, _entityID, _formContent, False)
             Catch ex As Exception
+                Cursor = Cursors.Default
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
 
             Finally
                 Cursor = Cursors.Default
@@ -142,6 +144,8 @@ Friend Class EventLogDialog
                         _success = True
                     End Using
                 Catch ex As Exception
+                    Cursor = Cursors.Default
+                    MsgBox(ex.Message, MsgBoxStyle.Exclamation)
 
                 Finally
                     con.Close()
@@ -151,7 +155,7 @@ Friend Class EventLogDialog
 
 
             ' The flag is set only after ExecuteNonQuery returns without an exception. A failure
-            ' shows no message.
+            ' shows the error message instead.
             If _success Then
                 MsgBox("The data has been restored successfully.", MsgBoxStyle.Information)
             End If
