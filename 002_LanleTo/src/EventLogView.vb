@@ -178,10 +178,11 @@ Public Class EventLogView
         Dim selID As Integer = GetActiveRowID()
         If selID <= 0 Then Return
 
-        Dim LogID As New EventLogDialog()
-        LogID.EventLogID = selID
-        LogID.LanguageID = LanguageID
-        LogID.ShowDialog()
+        Using LogID As New EventLogDialog()
+            LogID.EventLogID = selID
+            LogID.LanguageID = LanguageID
+            LogID.ShowDialog()
+        End Using
     End Sub
 
     Private Function GetActiveRowID() As Integer
