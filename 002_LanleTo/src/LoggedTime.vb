@@ -47,27 +47,28 @@ Public Class LoggedTime
 
 #Region "Events"
     Private Sub btnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
-        Dim eventDs As New EventDateDialog()
-        eventDs.LogTimeType = SelectedIndex
-        If SelectedIndex = LoggedTimeTypes.Custom Then
-            eventDs.StartDate = StartDate
-            eventDs.EndDate = EndDate
-        End If
-
-        If eventDs.ShowDialog = Windows.Forms.DialogResult.OK Then
-            _selectedIndex = eventDs.LogTimeType
-
-            If eventDs.LogTimeType = LoggedTimeTypes.Custom Then
-                ' The stored dates change only for Custom; other choices keep the previous dates.
-                _StartDate = eventDs.StartDate
-                _EndDate = eventDs.EndDate
+        Using eventDs As New EventDateDialog()
+            eventDs.LogTimeType = SelectedIndex
+            If SelectedIndex = LoggedTimeTypes.Custom Then
+                eventDs.StartDate = StartDate
+                eventDs.EndDate = EndDate
             End If
 
-            PopulateTimeName()
+            If eventDs.ShowDialog = Windows.Forms.DialogResult.OK Then
+                _selectedIndex = eventDs.LogTimeType
 
-            ' Raised only when the dialog is accepted, never when SelectedIndex is set in code.
-            RaiseEvent ValueChanged(Me, New EventArgs)
-        End If
+                If eventDs.LogTimeType = LoggedTimeTypes.Custom Then
+                    ' The stored dates change only for Custom; other choices keep the previous dates.
+                    _StartDate = eventDs.StartDate
+                    _EndDate = eventDs.EndDate
+                End If
+
+                PopulateTimeName()
+
+                ' Raised only when the dialog is accepted, never when SelectedIndex is set in code.
+                RaiseEvent ValueChanged(Me, New EventArgs)
+            End If
+        End Using
     End Sub
 #End Region
 
