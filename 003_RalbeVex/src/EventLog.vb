@@ -128,7 +128,7 @@ Public Class EventLog
                 oCmd.Parameters.Item("@InstitutionID").Value = institutionID
             End If
             ' An empty string would not be valid XML, so it is sent as NULL instead.
-            If eventData.Length = 0 Then
+            If String.IsNullOrEmpty(eventData) Then
                 oCmd.Parameters.Item("@EventData").Value = DBNull.Value
             Else
                 oCmd.Parameters.Item("@EventData").Value = eventData
