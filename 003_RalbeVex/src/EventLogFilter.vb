@@ -213,20 +213,20 @@ Public Class EventLogFilter
             ' The end is the start of tomorrow, so entries logged today fall inside the range.
             ' DateSerial rolls day overflow into the next month, so day 31 + 1 becomes day 1 of
             ' the following month.
-            EndDate = DateSerial(Date.Today.Year, Date.Today.Month, Date.Today.Day + 1).ToUniversalTime
+            EndDate = DateSerial(Date.Today.Year, Date.Today.Month, Date.Today.Day + 1)
 
             Select Case ctlLogTime.SelectedIndex
                 Case LoggedTime.LoggedTimeTypes.Today
-                    StartDate = Date.Today.ToUniversalTime
+                    StartDate = Date.Today
                 Case LoggedTime.LoggedTimeTypes.ThisWeek
                     ' This steps back to the week start. On day 2 falling on a Thursday (DayOfWeek
                     ' 4), the day becomes -2, and DateSerial rolls it back into the previous
                     ' month.
-                    StartDate = DateSerial(Date.Today.Year, Date.Today.Month, Date.Today.Day - Date.Today.DayOfWeek).ToUniversalTime
+                    StartDate = DateSerial(Date.Today.Year, Date.Today.Month, Date.Today.Day - Date.Today.DayOfWeek)
                 Case LoggedTime.LoggedTimeTypes.ThisMonth
-                    StartDate = DateSerial(Date.Today.Year, Date.Today.Month, 1).ToUniversalTime
+                    StartDate = DateSerial(Date.Today.Year, Date.Today.Month, 1)
                 Case LoggedTime.LoggedTimeTypes.ThisYear
-                    StartDate = DateSerial(Date.Today.Year, 1, 1).ToUniversalTime
+                    StartDate = DateSerial(Date.Today.Year, 1, 1)
                 Case LoggedTime.LoggedTimeTypes.Custom
                     StartDate = ctlLogTime.StartDate
                     EndDate = ctlLogTime.EndDate
@@ -291,7 +291,9 @@ Public Class EventLogFilter
                 cboCategory.SelectedIndex = ds.Category
                 cboSource.SelectedIndex = ds.Source
                 cboAccessType.SelectedIndex = ds.AccessType
-                txtPatientID.Text = ds.PersonID
+                txtUserID.Reset()
+                txtUserID.Text = ds.PersonID
+                Me.ValidateChildren()
                 txtPatientID.Text = ds.PatientID
                 txtEntityID.Text = ds.EntityID
 
@@ -317,7 +319,7 @@ Public Class EventLogFilter
                 ds.Category = cboCategory.SelectedIndex
                 ds.Source = cboSource.SelectedIndex
                 ds.AccessType = cboAccessType.SelectedIndex
-                ds.PersonID = txtPatientID.Text
+                ds.PersonID = txtUserID.PersonID
                 ds.PatientID = txtPatientID.Text
                 ds.EntityID = txtEntityID.Text
                 ds.WriteXml(dlg.FileName)
