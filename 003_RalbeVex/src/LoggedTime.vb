@@ -37,23 +37,24 @@ Public Class LoggedTime
 
 
     Private Sub btnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
-        Dim dlg As New EventDateDialog
-        dlg.LogTimeType = Me.SelectedIndex
-        If (Me.SelectedIndex = LoggedTimeTypes.Custom) Then
-            dlg.StartDate = StartDate.ToLocalTime
-            dlg.EndDate = EndDate.ToLocalTime
-        End If
-        If (dlg.ShowDialog() = Windows.Forms.DialogResult.OK) Then
-            ' The field is set directly so the text is refreshed only once, below.
-            _selectedIndex = dlg.LogTimeType
-            ' For any other period type, StartDate and EndDate keep their previous values.
-            If (dlg.LogTimeType = LoggedTimeTypes.Custom) Then
-                _StartDate = dlg.StartDate.ToUniversalTime
-                _EndDate = dlg.EndDate.ToUniversalTime
+        Using dlg As New EventDateDialog
+            dlg.LogTimeType = Me.SelectedIndex
+            If (Me.SelectedIndex = LoggedTimeTypes.Custom) Then
+                dlg.StartDate = StartDate.ToLocalTime
+                dlg.EndDate = EndDate.ToLocalTime
             End If
-            PopulateTimeName()
-            RaiseEvent ValueChanged(Me, New EventArgs)
-        End If
+            If (dlg.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+                ' The field is set directly so the text is refreshed only once, below.
+                _selectedIndex = dlg.LogTimeType
+                ' For any other period type, StartDate and EndDate keep their previous values.
+                If (dlg.LogTimeType = LoggedTimeTypes.Custom) Then
+                    _StartDate = dlg.StartDate.ToUniversalTime
+                    _EndDate = dlg.EndDate.ToUniversalTime
+                End If
+                PopulateTimeName()
+                RaiseEvent ValueChanged(Me, New EventArgs)
+            End If
+        End Using
     End Sub
     Private Sub PopulateTimeName()
         Select Case _selectedIndex
@@ -67,10 +68,10 @@ Public Class LoggedTime
                 TextBox1.Text = "This Year"
             Case LoggedTimeTypes.Custom
                 ' Two dates on the same calendar day show as a single date instead of a range.
-                If (DateDiff(DateInterval.Day, StartDate, EndDate) = 0) Then
-                    TextBox1.Text = StartDate.ToLongDateString
+                If (DateDiff(DateInterval.Day, StartDate.ToLocalTime, EndDate.ToLocalTime) = 0) Then
+                    TextBox1.Text = StartDate.ToLocalTime.ToLongDateString
                 Else
-                    TextBox1.Text = String.Format("From {0} To {1}", Me.StartDate.ToLongDateString, EndDate.ToLongDateString)
+                    TextBox1.Text = String.Format("From {0} To {1}", Me.StartDate.ToLocalTime.ToLongDateString, EndDate.ToLocalTime.ToLongDateString)
                 End If
             ' AnyTime, and any unlisted value, shows as Any Time.
             Case Else
