@@ -30,8 +30,8 @@ Public Class NumericBox
         If Not MyBase.Text Is Nothing Then
             If MyBase.Text.Length > 0 Then
                 If IsNumeric(MyBase.Text) Then
-                    ' Val normalizes the number, so "0042" becomes "42".
-                    wText = Val(MyBase.Text).ToString
+                    ' CDbl normalizes the number, so "0042" becomes "42".
+                    wText = CDbl(MyBase.Text).ToString
                 Else
                     MsgBox("This field ONLY accept numeric input. Please enter again.", MsgBoxStyle.Critical, "Invalid input")
                     e.Cancel = True
@@ -56,7 +56,7 @@ Public Class NumericBox
             wText = String.Empty
             If MyBase.Text.Length > 0 Then
                 If IsNumeric(MyBase.Text) Then
-                    wText = Val(MyBase.Text).ToString
+                    wText = CDbl(MyBase.Text).ToString
                 End If
             End If
             Return (wText)
