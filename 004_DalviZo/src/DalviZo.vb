@@ -339,6 +339,7 @@ Public Class DalviZo
         End If
 
         For Each dataNode As XmlNode In xNode.ChildNodes
+            If Not TypeOf dataNode Is XmlElement Then Continue For
             Dim bLock As Boolean = False
             ' Only the first lock attribute counts. An unrecognised value leaves bLock False.
             For Each att As Object In dataNode.Attributes
@@ -374,7 +375,7 @@ Public Class DalviZo
         Dim tableName As String = xNode.Name
         If tableName.Length > 0 Then
             Dim table As STable = GetDataTableByTableName(tableName)
-            table.ParseData(xNode)
+            If table IsNot Nothing Then table.ParseData(xNode)
         End If
     End Sub
 
@@ -389,11 +390,12 @@ Public Class DalviZo
     End Function
 
     ''' <summary>
-    ''' Only the first child node decides. An empty node gives False. Under XmlDocument's default
+    ''' Only the first child element decides. An empty node gives False. Under XmlDocument's default
     ''' whitespace handling, indentation is not kept as a child node.
     ''' </summary>
     Private Function IsTableNode(ByVal xNode As XmlNode) As Boolean
         For Each node As XmlNode In xNode.ChildNodes
+            If Not TypeOf node Is XmlElement Then Continue For
             If String.Compare(node.Name, "Row", True) = 0 Then Return True
             Exit For
         Next
