@@ -108,7 +108,7 @@ Public Class SDataGroup
                     Exit Sub
                 End If
             Next
-            _elements.Add(New SDataElement(GroupName, name, value, lock, ccode, caption, answers, elementName, mandatory, pageid, sDataType))
+            _elements.Add(New SDataElement(GroupName, name, value, lock, ccode, caption, answers, elementName, mandatory, pageid, sDataType) With {.Enabled = enabled})
         End If
     End Sub
 
