@@ -176,7 +176,7 @@ Friend Class AddDrugDialog
             drugClass = GetDrugClass(enteredName)
             'If not in the table, ask user to classify it
             If drugClass = -1 Then
-                Dim dlg As New AddDrugNameDialog With {
+                Using dlg As New AddDrugNameDialog With {
                     .DrugName = enteredName
                 }
                 If dlg.ShowDialog = DialogResult.OK Then
@@ -185,6 +185,7 @@ Friend Class AddDrugDialog
                         AddDrug(enteredName, drugClass)
                     End If
                 End If
+                End Using
             End If
             'User cancelled or cancel button or error occured
             If drugClass = -1 Then
