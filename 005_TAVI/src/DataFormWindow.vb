@@ -749,7 +749,10 @@ Public Class DataFormWindow
                 Case MsgBoxResult.No
 
                 Case MsgBoxResult.Yes
-                    Me.Submit()
+                    If Not Me.Submit() Then
+                        e.Cancel = True
+                        Return
+                    End If
 
                 Case MsgBoxResult.Cancel
                     e.Cancel = True
@@ -916,7 +919,7 @@ Public Class DataFormWindow
                 Beep()
             End If
         Catch ex As Exception
-
+            CSError.CSErrorHandler.Show(ex)
         End Try
     End Sub
 
@@ -955,6 +958,7 @@ Public Class DataFormWindow
                         If Me.tsbtnSubmit.Enabled Then
                             Dim b As Boolean = Me.Submit()
                             If b Then
+                                _dataForm.IsDataChanged = False
                                 DataAdaptor.SigningForm(g_FormInfo.FormID, g_UserInfo.UserID, CShort(g_UserInfo.HomeInstitutionID), g_ConnectionString)
                                 Me.Close()
                             End If
@@ -968,6 +972,7 @@ Public Class DataFormWindow
                         Me.Cursor = Cursors.Default
                     End Try
                 End If
+                dialog.Dispose()
             Else
                 MsgBox("Please submit the form first.", MsgBoxStyle.Information)
             End If
@@ -975,6 +980,7 @@ Public Class DataFormWindow
             Dim infoDialog As SignatureInfoDialog = New SignatureInfoDialog With {.SignatureUserID = g_FormInfo.SignatureUserID, .SignatureBy = g_FormInfo.SignatureUserName, .SignatureTime = g_FormInfo.SignatureTime, .UserID = g_UserInfo.UserID}
 
             Dim result As DialogResult = infoDialog.ShowDialog()
+            infoDialog.Dispose()
 
             ' Cancel from the signature info dialog is the route to unsigning. It asks for a
             ' reason and closes the window only if unsigning succeeds.
@@ -985,6 +991,7 @@ Public Class DataFormWindow
                         Me.Close()
                     End If
                 End If
+                dialog.Dispose()
 
             End If
         End If
