@@ -73,30 +73,31 @@ Public Class MedicationForm
             ' to sign.
             If Module1.g_FormInfo.FormID > 0 Then
 
-                Dim sfd As New SigningFormDialog
-                sfd.UserName = Module1.g_UserInfo.UserName
+                Using sfd As New SigningFormDialog
+                    sfd.UserName = Module1.g_UserInfo.UserName
 
-                If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    Me.Cursor = Cursors.WaitCursor
+                    If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        Me.Cursor = Cursors.WaitCursor
 
-                    Try
-                        ' An editable form is saved before signing, and is signed only if that
-                        ' save succeeds. A read-only form is signed as it stands.
-                        If Me.tsbtnSubmit.Enabled Then
-                            If ctlMeds.Submit Then
+                        Try
+                            ' An editable form is saved before signing, and is signed only if that
+                            ' save succeeds. A read-only form is signed as it stands.
+                            If Me.tsbtnSubmit.Enabled Then
+                                If ctlMeds.Submit Then
+                                    DataAdaptor.SigningForm(Module1.g_FormInfo.FormID, Module1.g_UserInfo.UserID, Module1.g_UserInfo.HomeInstitutionID, Module1.g_ConnectionString)
+                                    Me.Close()
+                                End If
+                            Else
                                 DataAdaptor.SigningForm(Module1.g_FormInfo.FormID, Module1.g_UserInfo.UserID, Module1.g_UserInfo.HomeInstitutionID, Module1.g_ConnectionString)
                                 Me.Close()
                             End If
-                        Else
-                            DataAdaptor.SigningForm(Module1.g_FormInfo.FormID, Module1.g_UserInfo.UserID, Module1.g_UserInfo.HomeInstitutionID, Module1.g_ConnectionString)
-                            Me.Close()
-                        End If
-                    Catch ex As Exception
-                        MsgBox(ex.Message, MsgBoxStyle.Critical)
-                    Finally
-                        Me.Cursor = Cursors.Default
-                    End Try
-                End If
+                        Catch ex As Exception
+                            MsgBox(ex.Message, MsgBoxStyle.Critical)
+                        Finally
+                            Me.Cursor = Cursors.Default
+                        End Try
+                    End If
+                End Using
             Else
                 MsgBox("Please submit the form first.", MsgBoxStyle.Information)
             End If
@@ -118,7 +119,9 @@ Public Class MedicationForm
                         Me.Close()
                     End If
                 End If
+                urd.Dispose()
             End If
+            sid.Dispose()
         End If
     End Sub
 
