@@ -13,11 +13,13 @@ Public Class StopDrugDialog
         End Set
     End Property
 
+    Private _DrugName As String = ""
     Public Property DrugName() As String
         Get
-            Return txtDrugName.Text
+            Return _DrugName
         End Get
         Set(ByVal value As String)
+            _DrugName = value
             txtDrugName.Text = value
         End Set
     End Property
@@ -94,6 +96,7 @@ Public Class StopDrugDialog
         ' open and the properties unchanged.
         If ValidateForm() Then
             Me.ReasonForStop = ctlStopReason.Value
+            Me._DrugName = txtDrugName.Text
             Me.StartDate = ctlStartDate.Text
             Me.StopDate = ctlStopDate.Text
             ' The whole edited text, including any units and frequency, comes back in Dosage.
@@ -113,6 +116,7 @@ Public Class StopDrugDialog
         ' Dosage, units and frequency are merged into one editable text. For example, "5", "mg"
         ' and "daily" show as "5mg daily".
         txtDosage.Text = String.Format("{0}{1} {2}", Me.Dosage, Me.Units, Me.Frequency)
+        Me.txtDrugName.Text = Me.DrugName
         Me.ctlStartDate.Text = Me.StartDate
         Me.ctlStopDate.Text = Me.StopDate
         Me.ctlStopReason.Value = Me.ReasonForStop
@@ -126,6 +130,7 @@ Public Class StopDrugDialog
     Private Function ValidateForm() As Boolean
         If Me.ctlStopReason.Value.Length = 0 Then
             ErrorProvider1.SetError(ctlStopReason, "Please provide reason for stop.")
+            ErrorProvider1.SetError(ctlStopDate, "")
             Return False
         Else
             ErrorProvider1.SetError(ctlStopReason, "")
