@@ -43,13 +43,13 @@ Friend Class StopReason
 
     ''' <summary>
     ''' Reverses BuildValue's " - " join: "Adverse effects - rash" gives "Adverse effects" and
-    ''' "rash". A hyphen at index 0 is not treated as a separator.
+    ''' "rash". Only the first " - " is a separator, and not when it is at index 0.
     ''' </summary>
     Private Sub PopulateValue()
-        If _value.IndexOf("-") > 0 Then
-            Dim values() As String = _value.Split("-"c)
-            Me.ctlStopReason.Value = values(0).Trim
-            Me.ctlSpecify.Value = values(1).Trim
+        Dim sep As Integer = _value.IndexOf(" - ")
+        If sep > 0 Then
+            Me.ctlStopReason.Value = _value.Substring(0, sep).Trim
+            Me.ctlSpecify.Value = _value.Substring(sep + 3).Trim
         Else
             Me.ctlStopReason.Value = _value
             Me.ctlSpecify.Value = ""
@@ -57,11 +57,15 @@ Friend Class StopReason
     End Sub
 
     Private Sub StopReason_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim stored As String = _value
+        _init = True
         InitDetailsCombobox()
         InitStopReasonCombobox()
+        _value = stored
         ' Runs after both choice lists are built, so the stored value reaches the child boxes
         ' last.
         PopulateValue()
+        _init = False
     End Sub
 
     Private Sub StopReason_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
