@@ -135,7 +135,7 @@ Public Class QAQuestionItem
         FlowLayoutPanel1.ResumeLayout(True)
 
         Me.Invalidate()
-        FlowLayoutPanel1.AutoScrollPosition = New Point(0, qa.Top)
+        FlowLayoutPanel1.AutoScrollPosition = New Point(0, qa.Top - FlowLayoutPanel1.AutoScrollPosition.Y)
     End Sub
 
     Private Sub QAPanel_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -162,8 +162,8 @@ Public Class QAQuestionItem
                 ' Type 0 puts the asker's own replies on the left and everyone else's on the
                 ' right, and must match the AnswerTypeID saved by AddAnswer.
                 AddAChatItem(UserName, UserID, Date.Now, answer, IIf(QuestionUserID = UserID, 0, 1), answerID)
+                txtChat.Text = String.Empty
             End If
-            txtChat.Text = String.Empty
         End If
 
         PerformAutoSize()
@@ -229,7 +229,9 @@ Public Class QAQuestionItem
     Public Sub Clear()
         ' Removing from the end keeps the remaining indexes valid while the collection shrinks.
         For i As Integer = FlowLayoutPanel1.Controls.Count - 1 To 0 Step -1
-            FlowLayoutPanel1.Controls.Remove(FlowLayoutPanel1.Controls.Item(i))
+            Dim removed As Control = FlowLayoutPanel1.Controls.Item(i)
+            FlowLayoutPanel1.Controls.Remove(removed)
+            removed.Dispose()
         Next
 
         ' Names restart at ChatBox1 for the next set of items.
