@@ -56,6 +56,8 @@ Friend Class ClinicDocumentTree
         ' The rebuilt tree may not list the home institution, so a node from the previous tree
         ' must not be kept.
         If _activeHomeInstitutionNode IsNot Nothing Then _activeHomeInstitutionNode = Nothing
+        _homeInstitutionNode = Nothing
+        _homeInstitutionInfo = String.Empty
 
         ptName = String.Format("{0} (#{1})", g_PatientInfo.PatientAbbrev, g_PatientInfo.FileNo)
         _root = tvMedicalRecords.Nodes.Add(ptName)
@@ -132,7 +134,12 @@ Friend Class ClinicDocumentTree
             'the new case node is opened
             p = New PTFolderProperties(PTFolderProperties.FolderTypes.Institution, g_HomeInstitutionID, 0, 0, 0, 0, True, True, _
             g_UserInfo.HomeInstitutionName, False, _homeInstitutionInfo)
-            OpenFolder(p.ToString, nodeTag)
+            If _activeHomeInstitutionNode IsNot Nothing Then
+                For Each n As TreeNode In _activeHomeInstitutionNode.Nodes
+                    If n.Tag IsNot Nothing AndAlso (New PTFolderProperties(n.Tag.ToString)).CaseID = caseID Then nodeTag = n.Tag.ToString
+                Next
+                OpenFolder(_activeHomeInstitutionNode.Tag.ToString, nodeTag)
+            End If
         End If
 	End Sub
 
@@ -571,7 +578,7 @@ Friend Class ClinicDocumentTree
     ''' </summary>
     Public Function ReopenPTCase(ByVal nodeTag As String) As Boolean
         Dim ptFolder As PTFolderProperties
-        Dim reopenDialog As ReopenCaseDialog
+        Dim reopenDialog As ReopenCaseDialog = Nothing
 
         If nodeTag.Length > 0 Then
             ptFolder = New PTFolderProperties(nodeTag)
@@ -589,6 +596,8 @@ Friend Class ClinicDocumentTree
                     End If
                 Catch ex As Exception
                     CSErrorHandler.Show(ex)
+                Finally
+                    If reopenDialog IsNot Nothing Then reopenDialog.Dispose()
                 End Try
 
             End If
@@ -671,6 +680,7 @@ Friend Class ClinicDocumentTree
                     grantAccessForm.UserName = g_UserInfo.UserName
                     grantAccessForm.CaseOwnerID = caseInstitution
                     grantAccessForm.ShowDialog()
+                    grantAccessForm.Dispose()
                 Else
                     MsgBox(My.Resources.B039, MsgBoxStyle.Exclamation)
                 End If
