@@ -429,6 +429,9 @@ Friend Class DemographicPanel
             ' DateDiff counts year boundaries crossed, not full years. A birth on the last day of
             ' a year, checked on the first day of the next, gives 1.
             Dim knonw_age As Integer = CInt(DateDiff(DateInterval.Year, CDate(bd), Date.Today))
+            If CDate(bd).AddYears(knonw_age) > Date.Today Then
+                knonw_age -= 1
+            End If
 
             ' Ages of 10 or less, or 100 or more, need confirmation. Answering No keeps focus on
             ' the picker.
