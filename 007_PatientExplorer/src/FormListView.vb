@@ -652,6 +652,7 @@ Friend Class FormListView
                 Beep()
             End If
         Catch ex As Exception
+            CSError.CSErrorHandler.Show(ex)
         End Try
     End Sub
 
@@ -975,6 +976,7 @@ Friend Class FormListView
                                        MsgBoxStyle.Exclamation, Nothing)
                             End If
                         End If
+                        frmUnlockReason.Dispose()
                     End If
 
 
