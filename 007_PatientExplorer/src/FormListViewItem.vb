@@ -160,6 +160,7 @@ Public Class FormListViewItem
                 Case PTFormAdaptor.FormOpenResults.NoAccessPermission
                     MsgBox(My.Resources.B023, MsgBoxStyle.Exclamation)
                 Case PTFormAdaptor.FormOpenResults.Succeed
+                    OpenForm = True
                 Case PTFormAdaptor.FormOpenResults.OtherFailure
             End Select
         Catch ex As Exception
@@ -217,17 +218,18 @@ Public Class FormListViewItem
         If (Me.FormID > 0 And Me.FormLocked = True) Then
             'Popup a dialog to ask user the reason for unlocking
             'the form
-            Dim reasonDlg As New PtDataAdaptor.UnlockReasonDialog()
+            Using reasonDlg As New PtDataAdaptor.UnlockReasonDialog()
 
-            If (reasonDlg.ShowDialog() = DialogResult.OK) Then
-                If (DataAdaptor.UnsigningForm(Me.FormID, reasonDlg.Reason, g_UserID, _
-                                              g_HomeInstitutionID, g_ConnectionString) = True) Then
-                    Return True
-                Else
-                    MsgBox("Failed to unlock the form. Please contact system administrator.", _
-                           MsgBoxStyle.Exclamation)
+                If (reasonDlg.ShowDialog() = DialogResult.OK) Then
+                    If (DataAdaptor.UnsigningForm(Me.FormID, reasonDlg.Reason, g_UserID, _
+                                                  g_HomeInstitutionID, g_ConnectionString) = True) Then
+                        Return True
+                    Else
+                        MsgBox("Failed to unlock the form. Please contact system administrator.", _
+                               MsgBoxStyle.Exclamation)
+                    End If
                 End If
-            End If
+            End Using
 
         End If
     End Function
