@@ -20,6 +20,11 @@ Friend Class GrantAccessDialog
     Dim _institutionList As New List(Of FenraLix.ItemWithID)
 
     ''' <summary>
+    ''' Set when the last grant call could not be saved, so the dialog stays open.
+    ''' </summary>
+    Dim _grantFailed As Boolean
+
+    ''' <summary>
     ''' Set these before the form is shown, because the Load handler reads them to build the
     ''' metadata row.
     ''' </summary>
@@ -33,6 +38,7 @@ Friend Class GrantAccessDialog
         ' Pushes pending edits from the bound combo and reason box into the dataset row, so GetXml
         ' sends the reason the user typed.
         Me.GrantAccessPermissionTableBindingSource.EndEdit()
+        _grantFailed = False
         If rbtInstitution.Checked Then
             'assign case to institution (HomeInstitutionID)
             GrantAccessToInstitution(CaseID, GrantToComboBox.SelectedValue)
@@ -40,6 +46,7 @@ Friend Class GrantAccessDialog
             ' "1" is the Update choice and "0" is Read-only, as set up in Load.
             GrantAccessToGroup(CaseID, GrantToComboBox.SelectedValue, ctlPermission.Value = "1")
         End If
+        If _grantFailed Then Exit Sub
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
@@ -182,6 +189,7 @@ Friend Class GrantAccessDialog
             grnAccCmd.Dispose()
         Catch ex As Exception
             CSError.CSErrorHandler.Show(ex)
+            _grantFailed = True
         Finally
             If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
@@ -204,6 +212,7 @@ Friend Class GrantAccessDialog
             grnAccCmd.Dispose()
         Catch ex As Exception
             CSError.CSErrorHandler.Show(ex)
+            _grantFailed = True
         Finally
             If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
