@@ -77,10 +77,12 @@ Friend Class ImageButton
         ' 3.5, stored as 4. Heights under 24 give a negative y.
         Dim y As Integer = (Me.Height - 24) / 2
         e.Graphics.DrawImage(ptImage, 3, y)
+        ptImage.Dispose()
         Dim flags As TextFormatFlags = TextFormatFlags.EndEllipsis Or TextFormatFlags.VerticalCenter Or TextFormatFlags.NoPadding
         Dim labelRect As Rectangle = Me.ClientRectangle
         ' Text starts 36 px in, leaving room for the icon drawn at x = 3.
         labelRect.Offset(36, 0)
+        labelRect.Width -= 36
         TextRenderer.DrawText(e.Graphics, Me.Caption, Me.Font, labelRect, Me.ForeColor, bkcolor, flags)
     End Sub
 
