@@ -40,7 +40,7 @@ Public Class ListViewComparer
             ' both are dates. Otherwise they use a culture-sensitive string compare. A pair where
             ' only one side is numeric therefore falls through to the date or text comparison.
             If IsNumeric(string_x) And IsNumeric(string_y) Then
-                Return Val(string_x).CompareTo(Val(string_y))
+                Return CDbl(string_x).CompareTo(CDbl(string_y))
             ElseIf IsDate(string_x) And IsDate(string_y) Then
                 Return Date.Parse(string_x).CompareTo(Date.Parse(string_y))
             Else
@@ -49,7 +49,7 @@ Public Class ListViewComparer
         Else
             ' Descending order swaps the operands rather than negating the result.
             If IsNumeric(string_x) And IsNumeric(string_y) Then
-                Return Val(string_y).CompareTo(Val(string_x))
+                Return CDbl(string_y).CompareTo(CDbl(string_x))
             ElseIf IsDate(string_x) And IsDate(string_y) Then
                 Return Date.Parse(string_y).CompareTo(Date.Parse(string_x))
             Else
