@@ -1,6 +1,7 @@
 Imports Microsoft.VisualBasic
 Imports System.Data
 Imports System.Data.SqlClient
+Imports System.Text.RegularExpressions
 
 ''' <summary>
 ''' Dialog that picks one of a user's patients. Set UserID before showing it, because Load reads it
@@ -71,8 +72,8 @@ Public Class MyPatientsForm
                 Dim dv As New DataView(_myPatient)
                 ' This is a prefix match, so typing "ab" keeps rows whose PatientAbbrev starts
                 ' with "ab". Quotes are doubled so a name like O'Neil does not break the filter
-                ' expression.
-                dv.RowFilter = String.Format("PatientAbbrev Like '{0}%'", Search.Replace("'", "''"))
+                ' expression. Wildcard and bracket characters are wrapped in brackets so they match literally.
+                dv.RowFilter = String.Format("PatientAbbrev Like '{0}%'", Regex.Replace(Search, "[\[\]*%]", "[$0]").Replace("'", "''"))
                 DataGridView1.DataSource = dv
             End If
         End If
