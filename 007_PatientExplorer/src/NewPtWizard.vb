@@ -53,6 +53,7 @@ Friend Class NewPtWizard
                             _steps = 4
                         Else
                             ctlDemographics.OpenPatientID(-1)
+                            _isNewPatient = True
                             ctlDemographics.Identifier = ctlSearchMethod.Identifier
                             _steps = 3
                         End If
@@ -69,6 +70,7 @@ Friend Class NewPtWizard
                         _steps = 4
                     Else
                         ctlDemographics.OpenPatientID(-1)
+                        _isNewPatient = True
                         If ctlSearchMethod.SearchMethod = ucPtWzdP2.SearchPatientMethods.byName Then
                             ctlDemographics.LastName = ctlPatientSearch.LastName
                             ctlDemographics.FirstName = ctlPatientSearch.FirstName
@@ -131,6 +133,7 @@ Friend Class NewPtWizard
                 ctlPatientSearch.Visible = True
                 ctlPatientSearch.BringToFront()
                 ctlFileNoPanel.Visible = False
+                btnBack.Enabled = True
                 ctlDemographics.Visible = False
                 ' Next stays as it was until PatientSelected fires from the list.
                 ctlPatientSearch.txtLastName.Focus()
@@ -142,7 +145,8 @@ Friend Class NewPtWizard
                 ctlDemographics.Visible = False
                 ctlFileNoPanel.Visible = True
                 ctlFileNoPanel.BringToFront()
-                btnNext.Enabled = ctlFileNoPanel.SelectedFileNo.Length > 1
+                btnNext.Enabled = ctlFileNoPanel.SelectedFileNo.Length > 2
+                btnBack.Enabled = True
             Case 4
                 ctlWelcome.Visible = False
                 ctlSearchMethod.Visible = False
