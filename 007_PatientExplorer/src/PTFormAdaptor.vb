@@ -169,6 +169,7 @@ Public Class PTFormAdaptor
 
     Public Function Open(formID As Integer) As FormOpenResults
         _formInfo.FormID = formID
+        _openResult = FormOpenResults.OtherFailure
 
         ' A connection string of 10 characters or fewer is treated as unset.
         If g_ConnectionString.Length <= 10 Then
@@ -179,7 +180,10 @@ Public Class PTFormAdaptor
 
         ' GetFormProperties must run first because it fills the CaseID and FormTypeID that the
         ' access check reads. AndAlso skips the check when no row is found.
-        If GetFormProperties(formID) AndAlso
+        Dim found As Boolean = GetFormProperties(formID)
+        ' A form that is found but may not be opened is a denial, as in the other Open overload.
+        If found Then _openResult = FormOpenResults.NoAccessPermission
+        If found AndAlso
            (CanOpen(_formInfo.CaseID) >= CaseAccessPermissions.ReadOnly And _formInfo.FormTypeID > 0) Then
 
             ' A locked form is always read-only. An unlocked one follows the case's read-only
@@ -199,6 +203,7 @@ Public Class PTFormAdaptor
 
             'Open the form from here
             OpenForm(ReadFormData(_formInfo.FormID))
+            _openResult = FormOpenResults.Succeed
 
         End If
         Return _openResult
