@@ -100,11 +100,8 @@ Friend Class PatientInfoBar
         End If
 
 
-        ' Height is set only for users who can view patient details; otherwise it keeps its
-        ' previous value, which may be 0.
-        If _canViewPatientID Then
-            Me.Height = FileNoLabel.Top + FileNoLabel.Height + 6
-        End If
+        ' Height is reset to fit the labels, including after a zero ID collapsed the bar.
+        Me.Height = FileNoLabel.Top + FileNoLabel.Height + 6
         Me.ResumeLayout()
 
     End Sub
@@ -205,15 +202,17 @@ Friend Class PatientInfoBar
         If g_PatientInfo Is Nothing Then Return
         If g_PatientInfo.PatientID <= 0 Then Return
 
-        Dim demographicsDialog As New PatientDemographicsDialog With {.PatientID = g_PatientInfo.PatientID, .ConnectionString = g_ConnectionString}
-        ' Data is reloaded only when the dialog returns OK.
-        If demographicsDialog.ShowDialog = DialogResult.OK Then
-            RefreshPatientData()
-        End If
+        Using demographicsDialog As New PatientDemographicsDialog With {.PatientID = g_PatientInfo.PatientID, .ConnectionString = g_ConnectionString}
+            ' Data is reloaded only when the dialog returns OK.
+            If demographicsDialog.ShowDialog = DialogResult.OK Then
+                RefreshPatientData()
+            End If
+        End Using
     End Sub
 
     Private Sub btnDelete_Click(sender As Object, e As EventArgs) Handles btnDelete.Click
 
+        If g_PatientInfo Is Nothing Then Return
         If g_PatientInfo.PatientID <= 0 Then Return
         If MsgBox(My.Resources.B001 & vbNewLine & My.Resources.B002, MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
 
