@@ -167,14 +167,15 @@ Public Class PtCaseDialog
 
         Catch ex As Exception
             CSError.CSErrorHandler.Show(ex)
+            Return
         Finally
             If cnn.State = ConnectionState.Open Then
                 cnn.Close()
             End If
         End Try
 
-        ' This runs outside the Try, so the exclusion reason is saved and the dialog returns OK
-        ' whether or not cssp_UpdateAPTCase raised.
+        ' This runs only when cssp_UpdateAPTCase succeeded, so the exclusion reason is saved and
+        ' the dialog returns OK after the case itself is saved.
         _studyProperties.CaseID = CaseID
         _studyProperties.ExcludeReason = ExclusionReasonTextBox.Text
         _studyProperties.Update()
