@@ -531,6 +531,7 @@ Public Class PtFormListView
                 Beep()
             End If
         Catch ex As Exception
+            CSError.CSErrorHandler.Show(ex)
         End Try
 
 
