@@ -312,6 +312,7 @@ Public Class StudyNode
                     PTCase.TransferACase(Me.CaseID, currentInstitutionID, newInstitutionID, g_ConnectionString)
                 End If
             End If
+            f.Dispose()
             Return True
         Else
             MsgBox(My.Resources.B038, MsgBoxStyle.Information)
@@ -367,6 +368,7 @@ Public Class StudyNode
             If f.ShowDialog = DialogResult.OK Then
                 isOK = True
             End If
+            f.Dispose()
         End If
         Return isOK
     End Function
