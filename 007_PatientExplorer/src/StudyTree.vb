@@ -52,6 +52,7 @@ Public Class StudyTree
             If Not newCase Is Nothing Then
                 Me.SelectedNode = newCase
                 Me.ShowStudyProperties()
+                Return newCase
             End If
         End If
         Return Nothing
