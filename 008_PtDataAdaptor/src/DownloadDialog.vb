@@ -110,7 +110,7 @@ Public Class DownloadDialog
           GetDocumentInfo = True
         End If
         command.Dispose()
-        Return True
+        Return GetDocumentInfo
       Catch ex As Exception
         MsgBox(ex.Message, MsgBoxStyle.Critical)
       Finally
@@ -263,7 +263,7 @@ Public Class DownloadDialog
   Private Function IsTargetFileExists() As Boolean
     Dim reRead As Boolean
     Dim row = GetMatchedRow()
-    If (row IsNot Nothing) AndAlso CType(row("DateLastUpdate"), Date) >= _dateModified Then reRead = True
+    If (row IsNot Nothing) AndAlso CType(row("DateLastUpdate"), Date) >= _dateModified.AddTicks(-(_dateModified.Ticks Mod TimeSpan.TicksPerSecond)) Then reRead = True
     If reRead Then
       Return File.Exists(_targetFile)
     Else
