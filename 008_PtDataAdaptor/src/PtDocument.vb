@@ -182,6 +182,7 @@ Public Class PtDocument
             If dlg.DownloadUploadResult Then
                 returnValue = dlg.DocumentID
             End If
+            dlg.Dispose()
         Else
             MsgBox(String.Format("{0} does not exist.", fileName), MsgBoxStyle.Exclamation, "Fails to import file.")
         End If
@@ -199,7 +200,9 @@ Public Class PtDocument
         dlg.ActionType = DownloadDialog.ActionTypes.Download
         dlg.ShowDialog()
 
-        Return dlg.DownloadUploadResult
+        Dim result As Boolean = dlg.DownloadUploadResult
+        dlg.Dispose()
+        Return result
     End Function
 
     ''' <summary>
