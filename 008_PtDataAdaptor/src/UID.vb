@@ -245,9 +245,9 @@ Public Class UID
                         Case "accesslevel"
                             AccessLevel = CType(Short.Parse(tNode.InnerText), AccessLevels)
                         Case "homeinstitutionid"
-                            ' Values outside -32768..32767 throw OverflowException here and stop
+                            ' Values outside the Integer range throw OverflowException here and stop
                             ' the parse.
-                            HomeInstitutionID = Short.Parse(tNode.InnerText)
+                            HomeInstitutionID = Integer.Parse(tNode.InnerText)
                         Case "homeinstitutionname"
                             HomeInstitutionName = tNode.InnerText
                         Case "homeinstitutionabbrev"
