@@ -34,6 +34,7 @@ Public Class sfmlParser
                             End If
                         Next
                     End If
+                    resultCode = True
                 End If
             End If
         Catch ex As Exception
@@ -65,13 +66,15 @@ Public Class sfmlParser
 
         If xNode.HasChildNodes Then
             For Each xN As System.Xml.XmlNode In xNode.ChildNodes
+                If TypeOf xN Is System.Xml.XmlElement Then
 
-                Dim columnName As String = xN.Name
-                ' InnerText flattens any nested markup into one string.
-                Dim columnText As String = xN.InnerText
+                    Dim columnName As String = xN.Name
+                    ' InnerText flattens any nested markup into one string.
+                    Dim columnText As String = xN.InnerText
 
-                EnsureFieldExist(tableName, columnName)
-                SetFieldValue(tableName, row, columnName, columnText)
+                    EnsureFieldExist(tableName, columnName)
+                    SetFieldValue(tableName, row, columnName, columnText)
+                End If
             Next
         End If
     End Sub
