@@ -50,8 +50,10 @@ Public Class ButtonListBarItems : Inherits CollectionBase
         Me.New(owner)
         Dim item As ButtonListBarItem
         For Each item In items
-            item.Owner = Me.m_owner
-            Me.InnerList.Add(item)
+            If item Is Nothing = False Then
+                item.Owner = Me.m_owner
+                Me.InnerList.Add(item)
+            End If
         Next
         Me.m_owner.OnItemChanged(Nothing)
         Exit Sub
