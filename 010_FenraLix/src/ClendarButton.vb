@@ -11,6 +11,8 @@ Public Class ClendarButton
     ''' </summary>
     Protected Overloads Overrides Sub OnPaint(ByVal pevent As PaintEventArgs)
         MyBase.OnPaint(pevent)
-        pevent.Graphics.DrawImage(My.Resources.calendar, New Rectangle(0, 0, Me.Width, Me.Height))
+        Using img As Image = My.Resources.calendar
+            pevent.Graphics.DrawImage(img, New Rectangle(0, 0, Me.Width, Me.Height))
+        End Using
     End Sub
 End Class
