@@ -165,7 +165,6 @@ Public Class DatePicker
             ' runs only when the text differs ignoring case.
             If String.Compare(newVal, _value, True) Then
                 FireDateChange(newVal)
-                OnPropertyChanged("Text")
             End If
         End Set
     End Property
@@ -232,9 +231,9 @@ Public Class DatePicker
             Cal.Location = Button1.PointToScreen(ctrLoc)
             Cal.ShowDialog()
 
-            Dim newText As String = String.Empty
+            Dim newText As String = _value
             ' The popup's handlers have already set Text. This re-reads the text box and stores
-            ' dates in long form. Text that is not a date gives an empty value here.
+            ' dates in long form. Text that is not a date keeps the value already held.
             If IsDate(txtDate.Text) Then newText = Convert.ToDateTime(txtDate.Text).ToLongDateString()
             FireDateChange(newText)
             txtDate.Focus()
@@ -334,7 +333,8 @@ Public Class DatePicker
 
     Private Sub DatePicker_Validating(sender As Object, e As CancelEventArgs) Handles Me.Validating
         Dim strDate As String = txtDate.Text.Trim()
-        ' Empty text passes only when AllowEmpty is set. Other text must parse with Date.TryParse,
+        ' Empty text passes only when AllowEmpty is set, and allowed unknown or year-only text
+        ' passes. Other text must parse with Date.TryParse,
         ' and future dates are rejected unless AllowFutureDate is set.
         e.Cancel = False
 
@@ -344,7 +344,7 @@ Public Class DatePicker
                 MsgBox("Please enter or select a date.", MsgBoxStyle.Critical)
                 e.Cancel = True
             End If
-        Else
+        ElseIf Not ((AllowUnknown And String.Compare(strDate, "unknown", True) = 0) Or (AllowYearOnly And IsNumeric(strDate))) Then
             Dim newDate = CDate(Nothing)
             If Date.TryParse(strDate, newDate) Then
 
