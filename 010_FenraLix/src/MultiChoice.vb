@@ -253,6 +253,7 @@ Imports System.ComponentModel
                 RemoveHandler CType(ctl, CheckBox).CheckedChanged, AddressOf CheckBox_CheckedChanged
             End If
             Controls.Remove(ctl)
+            ctl.Dispose()
         Next
 
         If _items.Count > 0 Then
@@ -287,7 +288,10 @@ Imports System.ComponentModel
     End Sub
 
     Private Function GetStringSize(ByVal ctl As String) As Size
-        Dim s As SizeF = Me.CreateGraphics.MeasureString(ctl, Me.Font)
+        Dim s As SizeF
+        Using g As Graphics = Me.CreateGraphics()
+            s = g.MeasureString(ctl, Me.Font)
+        End Using
         Return New Size(Math.Ceiling(s.Width), Math.Ceiling(s.Height))
     End Function
 
@@ -400,7 +404,10 @@ Imports System.ComponentModel
         SuspendLayout()
         ' Stored positions and the other box width are in 96-dpi units. At 120 dpi the ratio is
         ' 1.25, so (40, 20) becomes (50, 25) and a width of 100 becomes 125.
-        Dim ratio As Single = CreateGraphics.DpiX / 96.0!
+        Dim ratio As Single
+        Using g As Graphics = CreateGraphics()
+            ratio = g.DpiX / 96.0!
+        End Using
         If AutoLayout Then
             If _items.Count > 0 Then
                 Dim x As Integer = Padding.Left
@@ -454,6 +461,7 @@ Imports System.ComponentModel
             _dataFieldIndex = GetColumnIndex(DataField)
             If _dataTable.Rows.Count > 0 And _dataFieldIndex >= 0 Then
                 For i As Integer = 0 To _dataTable.Rows.Count - 1
+                    If _dataTable.Rows(i).RowState = DataRowState.Deleted Then Continue For
                     Dim value As String = _dataTable.Rows(i)(_dataFieldIndex).ToString
                     Dim chk As CheckBox = FindItem(value)
                     If chk IsNot Nothing Then
