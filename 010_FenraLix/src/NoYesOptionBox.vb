@@ -60,9 +60,10 @@ Partial Public Class NoYesOptionBox
                         CheckBox1.Checked = True
                         CheckBox2.Checked = False
                         _value = "No"
-                    ' Other text unchecks both boxes but keeps the previous _value.
+                    ' Other text unchecks both boxes and empties _value.
                     Case Else
                         Clear()
+                        _value = ""
                 End Select
             End If
             _ignoreClickAction = False
