@@ -64,9 +64,9 @@ Public Class NumericBox
     If MyBase.Text IsNot Nothing AndAlso MyBase.Text.Length > 0 Then
       ' User is implicitly required to enter only number/integer (MaskBox-like)
       If IsNumeric(MyBase.Text) = True Then
-        ' Val normalises the entry, e.g. "007.50" becomes "7.5". The Format string is not applied
+        ' CDbl normalises the entry, e.g. "007.50" becomes "7.5". The Format string is not applied
         ' to the displayed text here.
-        str0 = Val(MyBase.Text).ToString
+        str0 = CDbl(MyBase.Text).ToString
       Else
         ' ignore other events before this dialog is dismissed
         MsgBox("This field ONLY accept numeric input. Please enter again.", _
@@ -205,14 +205,14 @@ Public Class NumericBox
   Private Sub NumericBox_Validating(sender As Object, e As CancelEventArgs) Handles Me.Validating
     If Me.Text.Length > 0 Then
       If _minValue.Length > 0 Then
-        If Val(Me.Text) < Val(_minValue) Then
+        If CDbl(MyBase.Text) < Val(_minValue) Then
           MsgBox(String.Format("A minimum value for this field is {0}. Please enter again.", _minValue), MsgBoxStyle.Critical, "Invalid value")
           e.Cancel = True
         End If
       End If
 
       If _maxValue.Length > 0 Then
-        If Val(Me.Text) > Val(_maxValue) Then
+        If CDbl(MyBase.Text) > Val(_maxValue) Then
           MsgBox(String.Format("A maximum value for this field is {0}. Please enter again.", _maxValue), MsgBoxStyle.Critical, "Invalid value")
           e.Cancel = True
         End If
