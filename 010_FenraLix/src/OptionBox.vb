@@ -244,10 +244,11 @@ Public Class OptionBox
 
                 Using sbForeColor As SolidBrush = New SolidBrush(ForeColor)
                     ' Create the string formatting object
-                    Dim sfFormat As StringFormat = GetStringFormat()
+                    Using sfFormat As StringFormat = GetStringFormat()
 
-                    ' Display the value
-                    graphMain.DrawString(Text, Font, sbForeColor, ctlClientArea, sfFormat)
+                        ' Display the value
+                        graphMain.DrawString(Text, Font, sbForeColor, ctlClientArea, sfFormat)
+                    End Using
                 End Using
             ElseIf (_drawPrompt = True) Then
                 DrawTextPrompt(e.Graphics)
@@ -261,7 +262,9 @@ Public Class OptionBox
             Select Case BorderStyle
                 Case BorderStyles.Single
                     ' Draw a full border around the control
-                    e.Graphics.DrawRectangle(New Pen(Color.FromArgb(255, 127, 157, 185), 1F), ctlClientArea)
+                    Using borderPen As New Pen(Color.FromArgb(255, 127, 157, 185), 1F)
+                        e.Graphics.DrawRectangle(borderPen, ctlClientArea)
+                    End Using
                 Case BorderStyles.UnderLine
                     e.Graphics.DrawLine(Pens.LightGray, 0, ctlClientArea.Height, Width, ctlClientArea.Height)
             End Select
