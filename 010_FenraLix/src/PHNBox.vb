@@ -238,6 +238,7 @@ Public Class PHNBox
         End If
       ElseIf e.KeyCode = Keys.V Then
         Text = Clipboard.GetText()
+        e.SuppressKeyPress = True
       End If
     End If
   End Sub
