@@ -45,6 +45,11 @@ Partial Public Class PostalCodeBox
 				Case "us", "united states", "united states of america"
 					postalType = PostalCodeTypes.ZipCode
 			End Select
+			If postalType = PostalCodeTypes.Other Then
+				Dim changed As Boolean = _codeType = PostalCodeTypes.Other AndAlso _country <> value
+				_country = value
+				If changed Then RaiseEvent CountryChanged(Me, New System.EventArgs)
+			End If
 			SetPostalCodeType(postalType)
 		End Set
 	End Property
