@@ -167,7 +167,7 @@ Public Class SingleChoice
                 If _otherTextTextBox Is Nothing Then
                     Return 0
                 Else
-                    Return _otherTextTextBox.Width
+                    Return _otherTextboxWidth
                 End If
             Else
                 Return 0
@@ -266,6 +266,7 @@ Public Class SingleChoice
                         Me._otherCheckBox.Checked = False
                         Me._otherTextTextBox.Text = v
                     End If
+                    _value = v
                 Else
                     ' Matching against each Tag is trimmed and case-insensitive, so " YES "
                     ' selects a key "yes".
@@ -358,6 +359,7 @@ Public Class SingleChoice
                 RemoveHandler CType(ctl, CheckBox).CheckedChanged, AddressOf CheckBox_CheckedChanged
             End If
             Me.Controls.Remove(ctl)
+            ctl.Dispose()
         Next
 
         If _items.Count > 0 Then
@@ -428,8 +430,10 @@ Public Class SingleChoice
                 Me._otherTextTextBox.Location = otxtPt
                 ' The stored width is at 96 DPI and is scaled here. At 144 DPI the ratio is 1.5,
                 ' so a width of 100 becomes 150.
-                Dim ratio As Single = Me.CreateGraphics().DpiX / 96.0F
-                Me._otherTextTextBox.Width = CInt(_otherTextboxWidth * ratio)
+                Using g As System.Drawing.Graphics = Me.CreateGraphics()
+                    Dim ratio As Single = g.DpiX / 96.0F
+                    Me._otherTextTextBox.Width = CInt(_otherTextboxWidth * ratio)
+                End Using
             End If
         End If
         _layoutRequired = False
@@ -635,7 +639,6 @@ Public Class SingleChoice
         If e.KeyCode = Keys.Enter Then
             If _otherTextTextBox.Text.Trim.Length > 0 Then
                 Me.Value = Me._otherTextTextBox.Text
-                RaiseEvent ValueChanged(Me, New EventArgs)
             End If
         End If
     End Sub
