@@ -1,4 +1,5 @@
 Imports System.ComponentModel
+Imports System.Linq
 
 <DefaultBindingProperty("Value")>
 Public Class SingleChoiceBase
@@ -179,7 +180,7 @@ Public Class SingleChoiceBase
     Private Sub SingleChoiceBase_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Handlers are wired only on Load, so box clicks before Load do not update Value.
         _allowOther = False
-        For Each ctl As Control In Me.Controls
+        For Each ctl As Control In Me.Controls.Cast(Of Control)().ToArray()
             If TypeOf ctl Is CheckBox Then
                 AddHandler CType(ctl, CheckBox).CheckedChanged, AddressOf CheckBox_CheckedChanged
             End If
