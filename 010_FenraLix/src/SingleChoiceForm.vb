@@ -12,6 +12,7 @@ Public Class SingleChoiceForm
 	''' changes are not passed to ctlSingleChoice.
 	''' </summary>
 	Private Sub FrmSingleChoice_Load(sender As Object, e As EventArgs) Handles Me.Load
+		Me.KeyPreview = True
 		ctlSingleChoice.BackColor = Me.BackColor
 		ctlSingleChoice.LayoutDirection = FenraLix.SingleChoice.LayoutDicections.Vertical
 		ctlSingleChoice.Spacing = 6
