@@ -9,11 +9,13 @@ Public Class TimePickerDialog
 	End Sub
 
 	Private Sub Cancel_Button_Click(sender As System.Object, e As System.EventArgs) Handles btnCancel.Click
+		Me.AutoValidate = System.Windows.Forms.AutoValidate.Disable
 		Me.DialogResult = DialogResult.Cancel
 		Me.Close()
 	End Sub
 
 	Private Sub TimePickerDialog_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+		btnCancel.CausesValidation = False
 		If IsTime(Me.SelectedTime) Then
 			txtTime.Text = Me.SelectedTime
 		End If
