@@ -9,6 +9,7 @@ Imports FenraLix
 Friend Class GroupPersonDialog
     Private _PersonID As Integer
     Private _PersonGroupID As Integer
+    Private _saveSucceeded As Boolean
 
     Public Sub New()
         InitializeComponent()
@@ -39,9 +40,14 @@ Friend Class GroupPersonDialog
 
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        ' The save shows its own errors and does not rethrow them, so the dialog closes with OK
-        ' either way.
+        ' The save shows its own errors and does not rethrow them, so the dialog stays open when
+        ' the save did not complete.
+        _saveSucceeded = False
         AddOrUpdatePersonGroupItem()
+        If Not _saveSucceeded Then
+            Me.DialogResult = DialogResult.None
+            Return
+        End If
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
@@ -173,6 +179,7 @@ Friend Class GroupPersonDialog
                 New SqlParameter("@CurrentUserInstitution", My.Settings.HomeInstitutionID))
             cn.Open()
             cmd.ExecuteNonQuery()
+            _saveSucceeded = True
             cmd.Dispose()
         Catch ex As Exception
             CSError.CSErrorHandler.Show(ex)
