@@ -14,6 +14,9 @@ Friend Class InstitutionDialog
     ' keep track of whether there are unsaved changes
     Private _hasChanges As Boolean
 
+    ' set by Add or Update when saving the institution fails
+    Private _saveFailed As Boolean
+
 
     ' Get/Set the InstitutionId to display or 0 for a new id to create
     Private _InstitutionID As Short
@@ -43,12 +46,19 @@ Friend Class InstitutionDialog
 
             ' Zero and negative IDs both take the insert path, matching the Load rule that only
             ' IDs above 0 are edited.
+            _saveFailed = False
             If InstitutionID <= 0 Then
                 ' new institution to add
                 AddInstitution()
             Else
                 ' institution to update
                 UpdateInstitution()
+            End If
+
+            ' keep the dialog open when the institution could not be saved
+            If _saveFailed Then
+                Me.DialogResult = DialogResult.None
+                Exit Sub
             End If
 
             ' update institution studies
@@ -60,8 +70,8 @@ Friend Class InstitutionDialog
 
         End If
 
-        ' Add and Update catch and show their own errors, so this line runs whether or not the
-        ' save succeeded.
+        ' Add and Update catch and show their own errors, so this line runs only when the
+        ' save succeeded or nothing needed saving.
         Me.DialogResult = DialogResult.OK
         Me.Close()
 
@@ -292,9 +302,10 @@ Friend Class InstitutionDialog
 
         Catch ex As Exception
 
-            ' The error is shown and swallowed, so btnOK_Click carries on to the studies update
-            ' and closes the dialog.
+            ' The error is shown and flagged, so btnOK_Click skips the studies update
+            ' and keeps the dialog open.
             MsgBox(ex.Message, MsgBoxStyle.Critical)
+            _saveFailed = True
 
         Finally
 
@@ -354,6 +365,7 @@ Friend Class InstitutionDialog
         Catch ex As Exception
 
             MsgBox(ex.Message, MsgBoxStyle.Critical)
+            _saveFailed = True
 
         Finally
 
