@@ -139,7 +139,9 @@ Friend Class PermissionView
     Private Sub Clear()
         ' Removes from the end backwards so the remaining indexes stay valid.
         For i As Int32 = Me.Controls.Count - 1 To 0 Step -1
-            Me.Controls.Remove(Me.Controls.Item(i))
+            Dim ctl As Control = Me.Controls.Item(i)
+            Me.Controls.Remove(ctl)
+            ctl.Dispose()
         Next
     End Sub
 
