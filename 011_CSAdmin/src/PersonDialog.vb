@@ -9,6 +9,7 @@ Imports CSUser
 ''' </summary>
 Friend Class PersonDialog
     Private _isNew As Boolean
+    Private _updateFailed As Boolean
 
     Private _PersonID As Integer
 
@@ -32,12 +33,13 @@ Friend Class PersonDialog
         End If
 
         ' Commits pending bound edits to the row so HasChanges below sees them.
-        ATPersonBindingSource.EndEdit()
-
         Me.Validate()
+
+        ATPersonBindingSource.EndEdit()
         If PersonID > 0 Then
             If Me.ATPersonDataSet.HasChanges Then
                 DoUpdate()
+                If _updateFailed Then Return
             End If
         Else
             ' A new person is written by Insert from the control texts; the row added in Load is
@@ -70,10 +72,12 @@ Friend Class PersonDialog
     End Sub
 
     Private Sub DoUpdate()
+        _updateFailed = False
         Try
-            ' Errors are shown, not rethrown, so the dialog still closes with OK.
+            ' Errors are shown, not rethrown; the flag keeps the dialog open.
             Me.TableAdapterManager.UpdateAll(Me.ATPersonDataSet)
         Catch ex As Exception
+            _updateFailed = True
             CSErrorHandler.Show(ex)
         End Try
     End Sub
