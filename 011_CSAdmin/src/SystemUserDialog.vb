@@ -24,12 +24,17 @@ Friend Class SystemUserDialog
 
     Private _isNew As Boolean
 
+    Private _userSaveFailed As Boolean
+
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
 
         Try
-            ' UpdateUser shows its own errors and returns normally, and it returns early when no
-            ' home institution is selected, so the saves below run in either case.
+            ' UpdateUser shows its own errors; if the user row fails to save, the dialog stays open
+            ' and nothing else is saved. It returns early when no home institution is selected, and
+            ' the saves below then still run.
+            _userSaveFailed = False
             UpdateUser(My.Settings.csConnectionString, UserID)
+            If _userSaveFailed Then Return
 
             ' Permissions are sent only after the Permissions tab was opened and loaded them; an
             ' unopened tab sends nothing.
@@ -374,6 +379,7 @@ Friend Class SystemUserDialog
             cmd.Dispose()
 
         Catch err As Exception
+            _userSaveFailed = True
             MsgBox(err.Message, vbCritical Or MsgBoxStyle.OkOnly)
         Finally
             If con IsNot Nothing AndAlso con.State = ConnectionState.Open Then
@@ -392,9 +398,8 @@ Friend Class SystemUserDialog
             Dim cmd = New SqlCommand("cssp_IsUserExisted", con)
             cmd.CommandType = CommandType.StoredProcedure
 
-            ' Sent as SmallInt, so user IDs above 32767 make the call fail and the user is treated
-            ' as new.
-            Dim para As SqlParameter = cmd.Parameters.Add("@UserID", SqlDbType.SmallInt, -1)
+            ' Sent as Int, so the full range of user IDs can be checked.
+            Dim para As SqlParameter = cmd.Parameters.Add("@UserID", SqlDbType.Int, -1)
             para.Value = targetUserID
             con.Open()
             Dim rdr As SqlDataReader = cmd.ExecuteReader()
@@ -546,6 +551,11 @@ Friend Class SystemUserDialog
             rdr.Close()
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical Or vbOKOnly)
+        Finally
+            If con.State = ConnectionState.Open Then
+                con.Close()
+            End If
+            con.Dispose()
         End Try
 
         ' personID stays 0 when the person is not found or the copy fails, and then nothing is
@@ -608,6 +618,11 @@ Friend Class SystemUserDialog
             rdr.Close()
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical Or vbOKOnly)
+        Finally
+            If con.State = ConnectionState.Open Then
+                con.Close()
+            End If
+            con.Dispose()
         End Try
 
         Return res
