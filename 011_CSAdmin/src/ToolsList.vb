@@ -1,3 +1,4 @@
+Imports System.Text.RegularExpressions
 Imports System.Data.SqlClient
 Imports PtDataAdaptor
 Imports FenraLix
@@ -400,7 +401,7 @@ Friend Class ToolsList
                 ElseIf searchString.StartsWith("#") Then
                     ' The pattern has a leading % only, so "#son" matches names ending in "son".
                     ' Single quotes are doubled to stay inside the filter literal.
-                    dv.RowFilter = String.Format("Name Like '%{0}'", searchString.Substring(1).Replace("'", "''"))
+                    dv.RowFilter = String.Format("Name Like '%{0}'", Regex.Replace(searchString.Substring(1), "[\[\]*%]", "[$0]").Replace("'", "''"))
                 Else
                     Exit Sub
                 End If
@@ -420,7 +421,7 @@ Friend Class ToolsList
         Dim searchString As String = txtSearch.Text.Trim
         If searchString.Length > 1 And Not IsNumeric(searchString) And Not searchString.StartsWith("#") Then
             Dim dv As DataView = New DataView(_dataSource)
-            dv.RowFilter = String.Format("Name Like '{0}%'", searchString.Replace("'", "''"))
+            dv.RowFilter = String.Format("Name Like '{0}%'", Regex.Replace(searchString, "[\[\]*%]", "[$0]").Replace("'", "''"))
             dgvItems.DataSource = dv
         Else
             dgvItems.DataSource = _dataSource
@@ -449,7 +450,7 @@ Friend Class ToolsList
                             If userID > 0 Then
                                 EditSystemUser(userID, userName)
                             End If
-                        Case "05"
+                        Case Else
                             Dim personID As Integer = -2
                             Dim personName As String = ""
                             GetCurrentRowItems(personID, personName)
@@ -486,10 +487,11 @@ Friend Class ToolsList
         If index >= 0 Then
             Dim personID As Integer = CInt(dgvItems.Item(0, index).Value.ToString)
             If personID > 0 Then
-                Dim dlg As New PersonDialog
+                Using dlg As New PersonDialog
 
-                dlg.PersonID = personID
-                dlg.ShowDialog()
+                    dlg.PersonID = personID
+                    dlg.ShowDialog()
+                End Using
             End If
         End If
     End Sub
@@ -499,22 +501,24 @@ Friend Class ToolsList
         If userID = 1 And My.Settings.UserID <> 1 Then
             MsgBox(My.Resources.C100, MsgBoxStyle.Exclamation)
         Else
-            Dim dlg As New SystemUserDialog
-            dlg.UserID = userID
-            dlg.UserFullName = userFullName
-            dlg.UserType = CType(My.Settings.UserType, UID.UserTypes)
-            dlg.HomeInstitutionID = My.Settings.HomeInstitutionID
-            dlg.CurrentUserID = My.Settings.UserID
-            dlg.InstitutionID = My.Settings.InstitutionID
-            dlg.ConnectionString = ConnectionString
-            dlg.ShowDialog()
+            Using dlg As New SystemUserDialog
+                dlg.UserID = userID
+                dlg.UserFullName = userFullName
+                dlg.UserType = CType(My.Settings.UserType, UID.UserTypes)
+                dlg.HomeInstitutionID = My.Settings.HomeInstitutionID
+                dlg.CurrentUserID = My.Settings.UserID
+                dlg.InstitutionID = My.Settings.InstitutionID
+                dlg.ConnectionString = ConnectionString
+                dlg.ShowDialog()
+            End Using
         End If
     End Sub
 
     Private Sub EditInstitution(institutionID As Short)
-        Dim dlg As New InstitutionDialog
-        dlg.InstitutionID = institutionID
-        dlg.ShowDialog()
+        Using dlg As New InstitutionDialog
+            dlg.InstitutionID = institutionID
+            dlg.ShowDialog()
+        End Using
     End Sub
 
     Private Sub EditStudyProtocol(StudyProtocolID As Integer)
@@ -550,20 +554,22 @@ Friend Class ToolsList
     End Sub
 
     Private Sub AddPerson()
-        Dim dlg As New PersonDialog
-        dlg.PersonID = -1
+        Using dlg As New PersonDialog
+            dlg.PersonID = -1
 
-        If dlg.ShowDialog() = DialogResult.OK Then
-            RefreshItems()
-        End If
+            If dlg.ShowDialog() = DialogResult.OK Then
+                RefreshItems()
+            End If
+        End Using
     End Sub
     Private Sub AddInstitution()
-        Dim dlg As New InstitutionDialog
-        dlg.InstitutionID = -1
+        Using dlg As New InstitutionDialog
+            dlg.InstitutionID = -1
 
-        If dlg.ShowDialog() = DialogResult.OK Then
-            RefreshItems()
-        End If
+            If dlg.ShowDialog() = DialogResult.OK Then
+                RefreshItems()
+            End If
+        End Using
     End Sub
 
     ''' <summary>
@@ -603,6 +609,10 @@ Friend Class ToolsList
                     Case CAT_SYSTEN_USER
                         If userID >= 0 Then
                             EditSystemUser(userID, userName)
+                        End If
+                    Case Else
+                        If userID > 0 Then
+                            EditGroupPerson(userID, userName)
                         End If
 
                 End Select
@@ -701,9 +711,9 @@ Friend Class ToolsList
                                     Dim personID As Integer
                                     Dim personName As String = ""
                                     GetCurrentRowItems(personID, personName)
-                                    ' Rows with IDs of 1000 or less are never removed from a
+                                    ' Rows with IDs of 0 or less are never removed from a
                                     ' group, and no message says so.
-                                    If personID > 1000 Then
+                                    If personID > 0 Then
                                         If MessageBox.Show($"Do you really want to remove ""{personName}"" from the current person group?", "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                                             DeletePersonGroupItem(groupID, personID)
 
@@ -851,25 +861,27 @@ Friend Class ToolsList
     ''' </summary>
     Private Sub mnuAddPersonInGroup_Click(sender As Object, e As EventArgs) Handles mnuAddAs.Click
         Dim index As Integer = If(dgvItems.CurrentRow Is Nothing, -1, dgvItems.CurrentRow.Index)
-        If index >= 0 Then
+        If index >= 0 AndAlso CType(sender, ToolStripMenuItem).Tag IsNot Nothing Then
             Dim personID As Integer = CInt(dgvItems.Item(0, index).Value.ToString)
             Dim personGroupID As Integer = CInt(CType(sender, ToolStripMenuItem).Tag)
-            Dim dlg As New GroupPersonDialog
-            dlg.PersonID = personID
-            dlg.PersonGroupID = CInt(CType(sender, ToolStripMenuItem).Tag)
-            dlg.PersonName = dgvItems.Item(1, index).Value.ToString
-            dlg.GroupName = CType(sender, ToolStripMenuItem).Text
-            dlg.ShowDialog()
+            Using dlg As New GroupPersonDialog
+                dlg.PersonID = personID
+                dlg.PersonGroupID = CInt(CType(sender, ToolStripMenuItem).Tag)
+                dlg.PersonName = dgvItems.Item(1, index).Value.ToString
+                dlg.GroupName = CType(sender, ToolStripMenuItem).Text
+                dlg.ShowDialog()
+            End Using
         End If
 
     End Sub
 
     Private Sub EditGroupPerson(id As Integer, triageName As String)
         If id > 0 Then
-            Dim dlg As New GroupPersonDialog
-            dlg.PersonID = id
-            dlg.PersonGroupID = CInt(_subid)
-            dlg.ShowDialog()
+            Using dlg As New GroupPersonDialog
+                dlg.PersonID = id
+                dlg.PersonGroupID = CInt(_subid) - 1000
+                dlg.ShowDialog()
+            End Using
         End If
     End Sub
 
