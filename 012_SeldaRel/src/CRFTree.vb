@@ -42,8 +42,8 @@ Imports System.Data.SqlClient
     End Property
 
         ''' <summary>
-        ''' The children are cleared first, placeholder included. A SqlException is swallowed, which
-        ''' leaves the node empty and marked loaded, so expanding it again does not retry.
+        ''' The children are cleared first, placeholder included. A SqlException restores the
+        ''' placeholder and is shown, so expanding the node again retries the load.
         ''' </summary>
         Public Sub Load()
             Me.Nodes.Clear()
@@ -66,6 +66,9 @@ Imports System.Data.SqlClient
                         reader.Close()
                     End Using
                 Catch ex As SqlException
+                    Me.Nodes.Clear()
+                    Dim childNode As New FakeChildNode(Me)
+                    MessageBox.Show(ex.Message, Me.CRFName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Finally
                     If cn.State = ConnectionState.Open Then
                         cn.Close()
@@ -124,8 +127,8 @@ Public Class CRFTree
 
 
     ''' <summary>
-    ''' Without a connection string the tree is left empty. A SqlException is swallowed and leaves
-    ''' the nodes read so far.
+    ''' Without a connection string the tree is left empty. A SqlException is shown, and the
+    ''' nodes read so far stay.
     ''' </summary>
     Public Sub Load()
         Me.Nodes.Clear()
@@ -156,6 +159,7 @@ Public Class CRFTree
                     reader.Close()
                 End Using
             Catch ex As SqlException
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             Finally
                 If cn.State = ConnectionState.Open Then
                     cn.Close()
