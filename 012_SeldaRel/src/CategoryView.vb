@@ -214,9 +214,10 @@ Public Class CategoryView
         Catch ex As Exception
             MsgBox(ex.Message)
         Finally
-            ' Only the references are dropped here. Excel is not closed, so the workbook stays
-            ' open.
+            ' Screen updating is turned back on and the references are dropped here. Excel is not
+            ' closed, so the workbook stays open.
             If xApp IsNot Nothing Then
+                xApp.ScreenUpdating = True
                 xBook = Nothing
                 xApp = Nothing
                 GC.Collect()
