@@ -62,12 +62,16 @@ Partial Public Class CheckMaker
                 If drawMode = PageElement.DrawModes.Print Then bs += ButtonState.Flat
                 If Me._style = CheckMakerStyles.Square Then
                     If Me.BackColor <> Color.Transparent Then
-                        canvas.FillRectangle(New SolidBrush(Me.BackColor), Me._clientRect)
+                        Using bgBrush As New SolidBrush(Me.BackColor)
+                            canvas.FillRectangle(bgBrush, Me._clientRect)
+                        End Using
                     End If
                     ControlPaint.DrawCheckBox(canvas, Me._clientRect, bs)
                 Else
                     If Me.BackColor <> Color.Transparent Then
-                        canvas.FillEllipse(New SolidBrush(Me.BackColor), Me._clientRect)
+                        Using bgBrush As New SolidBrush(Me.BackColor)
+                            canvas.FillEllipse(bgBrush, Me._clientRect)
+                        End Using
                     End If
                     ControlPaint.DrawRadioButton(canvas, Me._clientRect, bs)
                 End If
@@ -81,7 +85,9 @@ Partial Public Class CheckMaker
                     ' This path uses X and Y directly, not ClientAreaRect.
                     Dim rcEllipse As New Rectangle(Me.X + nPenWidth, Me.Y + nPenWidth, Me.Width - nPenWidth - nPenWidth, Me.Height - nPenWidth - nPenWidth)
                     If Me.BackColor <> Color.Transparent Then
-                        canvas.FillEllipse(New SolidBrush(Me.BackColor), rcEllipse)
+                        Using bgBrush As New SolidBrush(Me.BackColor)
+                            canvas.FillEllipse(bgBrush, rcEllipse)
+                        End Using
                     End If
                     canvas.DrawEllipse(fPen, rcEllipse)
                     If Me._checked Then
