@@ -6,8 +6,10 @@ Public Class ClendarButton
     ''' </summary>
     Protected Overrides Sub OnPaint(ByVal pevent As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(pevent)
-        pevent.Graphics.DrawImage(My.Resources.calendar, _
-            New Rectangle(0, 0, Width, Height))
+        Using calendarImage As System.Drawing.Image = My.Resources.calendar
+            pevent.Graphics.DrawImage(calendarImage, _
+                New Rectangle(0, 0, Width, Height))
+        End Using
     End Sub
 
 End Class
