@@ -90,6 +90,8 @@ Public Class DDItemReader
 
         ItemName = String.Empty
 
+        _itemID = 0
+
         If g_connectionString.Length > 0 Then
 
             Dim spName As String
@@ -627,6 +629,7 @@ Public Class DDItemReader
             If s >= 8 And s <= 48 Then
 
                 Dim f2 As Font = New Font(f.Name, s, f.Style)
+                Dim oldFont As Font = Me.Font
 
                 ' Later lookup labels are built from Me.Font, so they pick up the new size.
                 MyBase.Font = f2
@@ -635,7 +638,18 @@ Public Class DDItemReader
                     item.Font = f2
                 Next
 
+                For Each item As TitledLabel In _lookups
+                    item.Font = f2
+                    item.TitleFont = f2
+                Next
+
+                _tableHeader = Nothing
+
+                oldFont.Dispose()
+
             End If
+
+            f.Dispose()
 
             LayoutElements()
 
