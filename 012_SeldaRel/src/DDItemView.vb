@@ -384,6 +384,7 @@ Public Class DDItemView
             cmd.ExecuteNonQuery()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Return
         Finally
             If Not cn Is Nothing Then
                 If cn.State = System.Data.ConnectionState.Open Then cn.Close()
@@ -408,8 +409,9 @@ Public Class DDItemView
         End If
         If AddOrUpdateDataDictionItem(_itemID) Then
             RaiseEvent ItemUpdated(Me, New EventArgs)
+            Return True
         End If
-        Return True
+        Return False
     End Function
 
     Private Function AddOrUpdateDataDictionItem(itemID As Integer) As Boolean
@@ -921,7 +923,7 @@ Public Class DDItemView
 
     Private Sub txtName_Validated(sender As System.Object, e As System.EventArgs) Handles txtName.Validated, _
         txtNormalvalueRange.Validated, _
-        txtNormalvalueRange.Validated, _
+        txtMinValue.Validated, _
         txtNormalvalueRange.Validated, _
         txtDefinition.Validated, _
         txtComments.Validated, _
