@@ -78,6 +78,7 @@ Public Class DDViewer
                 Case Else
                     ctlDefinition.Visible = False
                     ctlCatView.Visible = False
+                    ctlReader.Visible = False
 
             End Select
 
