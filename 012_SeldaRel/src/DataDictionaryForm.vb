@@ -146,7 +146,7 @@ Public Class DataDictionaryForm
     ''' <summary>
     ''' Runs once: the timer is stopped first so later ticks cannot repeat the setup. Load only
     ''' starts the timer, so this work happens after the form has been shown. Any exception here is
-    ''' swallowed and the cursor is still reset.
+    ''' reported in a message box and the cursor is still reset.
     ''' </summary>
     Private Sub tmrStart_Tick(sender As Object, e As EventArgs) Handles tmrStart.Tick
         tmrStart.Stop()
@@ -168,6 +168,7 @@ Public Class DataDictionaryForm
             ctlDDViewer.FolderPanelWidth = My.Settings.DDFolderWidth
 
         Catch ex As Exception
+            MsgBox(ex.Message, vbCritical + vbOKOnly)
 
         Finally
             Me.Cursor = Cursors.Default
