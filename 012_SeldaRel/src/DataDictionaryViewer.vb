@@ -296,7 +296,7 @@ Public Class DataDictionaryViewer
     ''' followed by exactly three letters or digits, e.g. "J45" or "J45.A1B".
     ''' </summary>
     Private Function IsICD10Code(strValue As String) As Boolean
-        Const pattern = "^[A-TV-Z]\d{2}(\.[A-Z\d]{3})?$|^\d{1,4}.\d{1,4}?$"
+        Const pattern = "^[A-TV-Z]\d{2}(\.[A-Z\d]{3})?$|^\d{1,4}\.\d{1,4}?$"
 
         If Not String.IsNullOrEmpty(strValue) Then
             Dim regex As New Regex(pattern)
@@ -348,11 +348,12 @@ Public Class DataDictionaryViewer
     ''' Display a list of DDItems to allow user to select 1 for viewing
     ''' </remarks>
     Private Function SelectFromList(tb As DataTable) As Integer
-        Dim dlg As New DDItemPickerForm
-        dlg.DataSource = tb
-        If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Return dlg.SelectedID
-        End If
+        Using dlg As New DDItemPickerForm
+            dlg.DataSource = tb
+            If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
+                Return dlg.SelectedID
+            End If
+        End Using
     End Function
 
     Private Sub DataTableView1_ItemDoubleClick(sender As Object, e As DDItemDoubleClickEventArgs) Handles ctlDataTableView.ItemDoubleClick
@@ -388,6 +389,11 @@ Public Class DataDictionaryViewer
         btnTableView.Checked = False
         btnLayoutView.Checked = False
         ShowHideSeachButtons(True)
+        mnuRefresh.Enabled = True
+        mnuAdd.Enabled = True
+        txtSearch.Enabled = True
+        tsbtnSearch.Enabled = True
+        lblLookingFor.Enabled = True
 
         tsbtnExcel.Enabled = CanExport()
 
@@ -413,6 +419,7 @@ Public Class DataDictionaryViewer
     End Sub
 
     Private Sub btnTableView_Click(sender As Object, e As EventArgs) Handles btnTableView.Click
+        GetActiveControlSplitDistance()
         ViewType = ViewTypes.DBTable
         btnCatView.Checked = False
         btnTableView.Checked = True
@@ -448,8 +455,8 @@ Public Class DataDictionaryViewer
             Dim app As New Excel.Application
             app.Visible = True
             Dim book As Excel.Workbook = app.Workbooks.Add()
-            ' Screen updating is off while the sheets are filled and is turned back on only after
-            ' the reader loop completes.
+            ' Screen updating is off while the sheets are filled and is turned back on in Finally,
+            ' even if filling stops part way.
             app.ScreenUpdating = False
             Dim index As Integer = 0
             Dim cnn As New SqlConnection(g_connectionString)
@@ -469,7 +476,6 @@ Public Class DataDictionaryViewer
                 Loop
                 reader.Close()
                 book.Sheets(1).Select()
-                app.ScreenUpdating = True
             Catch ex As Exception
                 MsgBox(ex.Message, vbCritical)
             Finally
@@ -477,6 +483,7 @@ Public Class DataDictionaryViewer
                 ' Dropping the references and forcing collection and finalizers lets the runtime
                 ' release its COM references to the workbook and Excel.
                 If app IsNot Nothing Then
+                    app.ScreenUpdating = True
                     book = Nothing : app = Nothing
                     GC.Collect() ' force final cleanup!
                     GC.WaitForPendingFinalizers()
@@ -573,7 +580,7 @@ Public Class DataDictionaryViewer
         tsbtnSearch.Visible = status
         txtSearch.Visible = status
         lblLookingFor.Visible = status
-        mnuAdd.Visible = status
+        mnuAdd.Visible = status AndAlso EditLevel = DDItemView.EditLevels.FullControl
         mnuRefresh.Visible = status
         ToolStripSeparator1.Visible = status
         ToolStripSeparator2.Visible = status
