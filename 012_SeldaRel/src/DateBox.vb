@@ -116,9 +116,9 @@ Partial Public Class DateBox
             dt.SelectedDate = Date.Today
         End If
         dt.StartPosition = FormStartPosition.Manual
-        ' The popup opens below the box when Top is in the upper half of the screen, and above it
-        ' otherwise.
-        If Me.Top < (My.Computer.Screen.Bounds.Height / 2) Then
+        ' The popup opens below the box when its screen position is in the upper half of the screen,
+        ' and above it otherwise.
+        If Me.PointToScreen(Point.Empty).Y < (My.Computer.Screen.Bounds.Height / 2) Then
             dt.Location = Me.PointToScreen(New Point(0, Me.Height))
         Else
             dt.Location = Me.PointToScreen(New Point(0, -dt.Height))
@@ -128,6 +128,7 @@ Partial Public Class DateBox
             ' Format.
             Me.Text = dt.SelectedDate.ToString
         End If
+        dt.Dispose()
     End Sub
 
     Private Sub DateBox_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
