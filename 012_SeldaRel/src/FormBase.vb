@@ -213,7 +213,10 @@ Public Class FormBase
             ' screen DPI; zoom 1.0 at 144 DPI gives g_ScaleRatio 1.5.
             If Value >= 0.5 And Value <= 5 Then
                 g_ZoomRatio = Value
-                Dim iScaleFactor As Single = (Me.CreateGraphics.DpiX / 96)
+                Dim iScaleFactor As Single
+                Using gDpi As Graphics = Me.CreateGraphics
+                    iScaleFactor = (gDpi.DpiX / 96)
+                End Using
                 g_ScaleRatio = g_ZoomRatio * iScaleFactor
                 Me.SuspendLayout()
 
@@ -345,10 +348,10 @@ Public Class FormBase
                 Else
                     ' Pages before the target have their highlight cleared.
                     vPage.HighlightElement(String.Empty)
-                    ' A page before the target adds its height less the gap measured between
+                    ' A page before the target adds its height plus the gap measured between
                     ' the first two pages. If no page matches, the total of all these still
                     ' triggers a scroll below.
-                    iPosY = iPosY + (Me.Controls(i).Height - spaceBetweenPage)
+                    iPosY = iPosY + (Me.Controls(i).Height + spaceBetweenPage)
                 End If
                 iPageNumber += 1
             Next
