@@ -31,7 +31,7 @@ Public Class FormItemTreeNode
     End Property
     Public Sub Load()
 
-        ' Clearing first means Loaded reports True from here on, whatever the query returns.
+        ' Clearing first means Loaded reports True from here on, unless the query fails and the placeholder is restored.
         Me.Nodes.Clear() 'remove fake node
 
         Using cn As New SqlConnection(g_connectionString)
@@ -55,6 +55,9 @@ Public Class FormItemTreeNode
                 End Using
 
             Catch sqex As SqlException
+                Me.Nodes.Clear()
+                Dim retryDummyNode As New FakeChildNode(Me)
+                MessageBox.Show(sqex.Message, Me.FormName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 If cn.State = ConnectionState.Open Then cn.Close()
             End Try

@@ -194,9 +194,8 @@ Public Class PageLayoutViewer
         End If
         _currentPage = Nothing
 
-        ' Every child of a form is cast to PageItemTreeNode, unlike the TypeOf filter used for CRF
-        ' children.
-        For Each pageNode As PageItemTreeNode In formNode.Nodes
+        ' Only page nodes are searched; a placeholder left by a failed load is skipped.
+        For Each pageNode As PageItemTreeNode In formNode.Nodes.OfType(Of PageItemTreeNode)()
             If FindDDItemInAPage(itemID, pageNode) Then
                 _currentPage = pageNode
                 Return True
