@@ -416,8 +416,8 @@ Public Class FormMapView
                 _root.ForeColor = System.Drawing.SystemColors.WindowText
             End If
         End If
-        ' Root status is recomputed only when a group node changed.
-        If TypeOf e.Node Is DataGroupTreeNode Then
+        ' Root status is recomputed when a group or element node changed.
+        If TypeOf e.Node Is DataGroupTreeNode OrElse TypeOf e.Node Is ElementTreeNode Then
             SetRootReviewStatus()
         End If
         SetReviewChangedStatus(True)
