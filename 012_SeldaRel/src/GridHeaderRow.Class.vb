@@ -76,7 +76,9 @@ Public Class GridHeaderRow
 
         ' The background is filled before the cells are drawn, so the cells paint over it.
         If Me.BackColor <> Color.Transparent Then
-            canvas.FillRectangle(New SolidBrush(Me.BackColor), Me.ClientAreaRect)
+            Using backBrush As New SolidBrush(Me.BackColor)
+                canvas.FillRectangle(backBrush, Me.ClientAreaRect)
+            End Using
         End If
 
         For Each element In Elements
