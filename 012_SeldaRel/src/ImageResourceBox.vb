@@ -56,5 +56,6 @@ Public Class ImageResourceBox
         ' DrawRectangle includes its far edge, so the rectangle is one pixel smaller than the
         ' control; a 100x75 box gets a border over pixels 0-99 by 0-74.
         e.Graphics.DrawRectangle(pen, rect)
+        pen.Dispose()
     End Sub
 End Class
