@@ -87,10 +87,12 @@ Public Class ImageResourceForm
         If openDlg.ShowDialog() = DialogResult.OK Then
             'Upload image to db
             Dim imgMngr As ImageResourceManager = New ImageResourceManager()
-            Dim resourceID As Integer = CInt(imgMngr.UploadImageToDB(openDlg.FileName, g_connectionString))
+            Dim resourceID As String = CStr(imgMngr.UploadImageToDB(openDlg.FileName, g_connectionString))
 
             'Add new item to the UI
-            AddItem(CStr(resourceID))
+            If Not String.IsNullOrEmpty(resourceID) Then
+                AddItem(resourceID)
+            End If
         End If
     End Sub
 
