@@ -93,9 +93,10 @@ Public Class ImageResourceManager
 
     Private Function SaveImageToLocal(img As Image) As Boolean
         Try
-            Dim g As New Bitmap(img)
-            ' Save with only a path does not choose the format from the file extension.
-            g.Save(_targetFile)
+            Using g As New Bitmap(img)
+                ' Save with only a path does not choose the format from the file extension.
+                g.Save(_targetFile)
+            End Using
             Return True
         Catch ex As Exception
             Return False
@@ -122,6 +123,7 @@ Public Class ImageResourceManager
                 If Not byteArray Is Nothing Then
                     Using memoryStream As New MemoryStream(byteArray, 0, byteArray.Length)
                         memoryStream.Write(byteArray, 0, byteArray.Length)
+                        memoryStream.Position = 0
                         resultImage = Image.FromStream(memoryStream, True)
                     End Using
                 End If
@@ -168,7 +170,7 @@ Public Class ImageResourceManager
                     cmd.Parameters.Add(param)
                     connection.Open()
                     cmd.ExecuteNonQuery()
-                    resourceGuid = CStr(param.Value)
+                    resourceGuid = param.Value.ToString()
                     cmd.Dispose()
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Critical)
@@ -180,12 +182,13 @@ Public Class ImageResourceManager
             End Using
             If resourceGuid.Length > 0 Then
                 Dim newImage As String = BuildFileName(resourceGuid, extension)
-                ' The index row is written before the file is copied into the cache folder.
-                AddNewRecord(resourceGuid, newImage, System.DateTime.Now)
-
+                ' The file is copied into the cache folder before the index row is written.
                 Dim imagePath As String = Path.Combine(SettingPath, "images")
+                If Directory.Exists(imagePath) = False Then Directory.CreateDirectory(imagePath)
                 _targetFile = Path.Combine(imagePath, newImage)
                 System.IO.File.Copy(fileName, _targetFile, True)
+
+                AddNewRecord(resourceGuid, newImage, System.DateTime.Now)
             End If
         Else
             MsgBox(String.Format("{0} does not exist.", fileName), MsgBoxStyle.Exclamation, "Fails to import file.")
