@@ -398,9 +398,11 @@ Partial Public Class MultipleChoice
             End If
         Next item
 
-        ' If no texts were given, the node's inner text is used instead.
-        If _texts.Length = 0 AndAlso xNode.InnerText IsNot Nothing AndAlso Not xNode.InnerText.StartsWith("<") Then
-            _texts = xNode.InnerText
+        ' If no texts were given, the node's own text is used instead, without the text of its
+        ' child elements.
+        Dim ownText As String = String.Concat(xNode.ChildNodes.OfType(Of XmlText)().Select(Function(n) n.Value))
+        If _texts.Length = 0 AndAlso Not ownText.StartsWith("<") Then
+            _texts = ownText
         End If
 
         ' we need to know if allowOther was changed
