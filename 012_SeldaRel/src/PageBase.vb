@@ -353,18 +353,19 @@ Public Class PageBase
             ' The font size follows the zoom, but the margins follow the scale. For example, at
             ' scale 1 with width 816 and text 80 wide, the page text starts at 816 - 80 - 72 =
             ' 664.
-            Dim pageFont As New Font(_baseFont.FontFamily, _baseFont.Size * g_ZoomRatio)
-            Dim pageString As String = String.Format("Page {0} of {1}", _pageNumber, _totalPages)
-            Dim fontsize = canvas.MeasureString(pageString, pageFont)
-            Dim leftMargin As Single = Me.Width - fontsize.Width - 72 * g_ScaleRatio
-            Dim topMargin As Single = Me.Height - fontsize.Height - 24 * g_ScaleRatio
-            canvas.DrawString(pageString, pageFont, Brushes.Black, leftMargin, topMargin)
-            ' The InstitutionName getter never returns an empty string, so the name is drawn
-            ' whenever InstitutionNameVisible is True.
-            If InstitutionNameVisible And InstitutionName.Length > 0 Then
-                leftMargin = 44 * g_ScaleRatio
-                canvas.DrawString(InstitutionName, pageFont, Brushes.Black, leftMargin, topMargin)
-            End If
+            Using pageFont As New Font(_baseFont.FontFamily, _baseFont.Size * g_ZoomRatio)
+                Dim pageString As String = String.Format("Page {0} of {1}", _pageNumber, _totalPages)
+                Dim fontsize = canvas.MeasureString(pageString, pageFont)
+                Dim leftMargin As Single = Me.Width - fontsize.Width - 72 * g_ScaleRatio
+                Dim topMargin As Single = Me.Height - fontsize.Height - 24 * g_ScaleRatio
+                canvas.DrawString(pageString, pageFont, Brushes.Black, leftMargin, topMargin)
+                ' The InstitutionName getter never returns an empty string, so the name is drawn
+                ' whenever InstitutionNameVisible is True.
+                If InstitutionNameVisible And InstitutionName.Length > 0 Then
+                    leftMargin = 44 * g_ScaleRatio
+                    canvas.DrawString(InstitutionName, pageFont, Brushes.Black, leftMargin, topMargin)
+                End If
+            End Using
         End If
     End Sub
 
@@ -377,12 +378,13 @@ Public Class PageBase
             Dim limitW As Integer = Me.Width * 0.5
             Dim fontsize As Single = 8
             While True
-                Dim pageFont As New Font(Me.Font.Name, fontsize)
-                If (canvas.MeasureString(_waterMaker, pageFont).Width < limitW) And (fontsize <= 36) Then
-                    fontsize += 1
-                Else
-                    Exit While
-                End If
+                Using pageFont As New Font(Me.Font.Name, fontsize)
+                    If (canvas.MeasureString(_waterMaker, pageFont).Width < limitW) And (fontsize <= 36) Then
+                        fontsize += 1
+                    Else
+                        Exit While
+                    End If
+                End Using
             End While
 
             ' The watermark is drawn as red at alpha 96 of 255 so page content shows through. It
@@ -393,10 +395,11 @@ Public Class PageBase
                 sf.LineAlignment = StringAlignment.Center
                 sf.Trimming = StringTrimming.None
 
-                Dim pageFont As New Font(Me.Font.Name, fontsize)
-                Dim drawRect As New Rectangle(0, Me.Height - pageFont.Height - 12,
-                                              Me.Width, pageFont.Height + 12)
-                canvas.DrawString(_waterMaker, pageFont, sBrush, drawRect, sf)
+                Using pageFont As New Font(Me.Font.Name, fontsize)
+                    Dim drawRect As New Rectangle(0, Me.Height - pageFont.Height - 12,
+                                                  Me.Width, pageFont.Height + 12)
+                    canvas.DrawString(_waterMaker, pageFont, sBrush, drawRect, sf)
+                End Using
             End Using
         End If
     End Sub
@@ -431,6 +434,7 @@ Public Class PageBase
             Next
             _pageElements.Clear()
         End If
+        _elementIndex.Clear()
         ' Element controls have already been removed, so this snapshot holds only the controls
         ' that did not come from page elements. ZoomPage later zooms these alongside the elements.
         _customControls.Clear()
@@ -487,10 +491,8 @@ Public Class PageBase
         ' This is outside the Try, so layout resumes even when parsing throws after SuspendLayout.
         Me.ResumeLayout(True)
 
-        AfterLoadPageSetting()
-
-        ' The index is rebuilt after AfterLoadPageSetting. Overrides of that method therefore
-        ' still see the previous load's index, or an empty one on the first load. When two
+        ' The index is rebuilt before AfterLoadPageSetting, so overrides of that method see the
+        ' current load's elements. When two
         ' elements share an ID, the first one in page order wins, and elements with no ID are
         ' never indexed.
         _elementIndex.Clear()
@@ -501,6 +503,9 @@ Public Class PageBase
                 _elementIndex.Add(_pageElements(i).ID, i)
             End If
         Next
+
+        AfterLoadPageSetting()
+
         _init = False
         Me.Invalidate()
     End Sub
