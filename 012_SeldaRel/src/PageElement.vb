@@ -1265,10 +1265,8 @@ Public MustInherit Class PageElement
                         ' Copy a child element (recursively).
                         CopyXNode(writer, oChild)
                     ElseIf oChild.NodeType = System.Xml.XmlNodeType.Text Then
-                        ' This writes the parent's InnerText, not the child's own value. The two
-                        ' are the same only when the parent holds a single text node and no child
-                        ' elements.
-                        writer.WriteString(xNode.InnerText)
+                        ' This writes the text node's own value.
+                        writer.WriteString(oChild.Value)
                     End If
 
                 Next
@@ -1636,6 +1634,7 @@ Public MustInherit Class PageElement
                 ' SetClip replaces the canvas clip and is not reset here. Derived classes draw
                 ' inside it, and the caller must reset the clip before drawing the next element.
                 canvas.SetClip(path)
+                path.Dispose()
             End If
         End If
     End Sub
@@ -1659,39 +1658,50 @@ Public MustInherit Class PageElement
 
     Public Sub DrawTextBox(ByVal canvas As Drawing.Graphics, ByVal drawMode As DrawModes, ByVal box As Windows.Forms.TextBox, ByVal underLine As Boolean, ByVal rect As Rectangle)
 
-        Dim sf As New Drawing.StringFormat
-        ' A multiline box is always drawn top-left aligned with a dark gray border. drawMode,
-        ' TextAlign and underLine are ignored for it.
-        If box.Multiline Then
-            sf.Alignment = Drawing.StringAlignment.Near
-            canvas.DrawString(box.Text, box.Font, New SolidBrush(box.ForeColor), rect, sf)
-            canvas.DrawRectangle(New Drawing.Pen(Drawing.Color.DarkGray), rect)
-            Return
-        End If
-
-        ' Screen mode draws only the text, with no underline or outline.
-        Select Case box.TextAlign
-            Case HorizontalAlignment.Center
-                sf.Alignment = StringAlignment.Center
-            Case HorizontalAlignment.Left
-                sf.Alignment = StringAlignment.Near
-            Case HorizontalAlignment.Right
-                sf.Alignment = StringAlignment.Far
-        End Select
-
-        canvas.DrawString(box.Text, box.Font, New SolidBrush(box.ForeColor), rect, sf)
-        If drawMode = DrawModes.Print Then
-            If underLine Then
-                ' The underline's Y comes from the box's Top but its X range comes from rect.
-                ' Example: box.Top 50 and rect.Height 20 put the line at Y 69.
-                Dim bpY As Integer = box.Top + rect.Height - 1
-                canvas.DrawLine(New Drawing.Pen(box.ForeColor), rect.Left, bpY, rect.Left + rect.Width, bpY)
+        Using sf As New Drawing.StringFormat
+            ' A multiline box is always drawn top-left aligned with a dark gray border. drawMode,
+            ' TextAlign and underLine are ignored for it.
+            If box.Multiline Then
+                sf.Alignment = Drawing.StringAlignment.Near
+                Using textBrush As New SolidBrush(box.ForeColor)
+                    canvas.DrawString(box.Text, box.Font, textBrush, rect, sf)
+                End Using
+                Using borderPen As New Drawing.Pen(Drawing.Color.DarkGray)
+                    canvas.DrawRectangle(borderPen, rect)
+                End Using
+                Return
             End If
-        ElseIf drawMode = DrawModes.Cursor Then
-            ' The cursor outline uses the TextBox bounds, not rect, so it can differ from where
-            ' the text was drawn.
-            canvas.DrawRectangle(New Drawing.Pen(box.ForeColor), box.Left, box.Top, box.Width, box.Height)
-        End If
+
+            ' Screen mode draws only the text, with no underline or outline.
+            Select Case box.TextAlign
+                Case HorizontalAlignment.Center
+                    sf.Alignment = StringAlignment.Center
+                Case HorizontalAlignment.Left
+                    sf.Alignment = StringAlignment.Near
+                Case HorizontalAlignment.Right
+                    sf.Alignment = StringAlignment.Far
+            End Select
+
+            Using textBrush As New SolidBrush(box.ForeColor)
+                canvas.DrawString(box.Text, box.Font, textBrush, rect, sf)
+            End Using
+            If drawMode = DrawModes.Print Then
+                If underLine Then
+                    ' The underline's Y comes from the box's Top but its X range comes from rect.
+                    ' Example: box.Top 50 and rect.Height 20 put the line at Y 69.
+                    Dim bpY As Integer = box.Top + rect.Height - 1
+                    Using linePen As New Drawing.Pen(box.ForeColor)
+                        canvas.DrawLine(linePen, rect.Left, bpY, rect.Left + rect.Width, bpY)
+                    End Using
+                End If
+            ElseIf drawMode = DrawModes.Cursor Then
+                ' The cursor outline uses the TextBox bounds, not rect, so it can differ from where
+                ' the text was drawn.
+                Using outlinePen As New Drawing.Pen(box.ForeColor)
+                    canvas.DrawRectangle(outlinePen, box.Left, box.Top, box.Width, box.Height)
+                End Using
+            End If
+        End Using
     End Sub
 
 
@@ -1760,6 +1770,9 @@ Public MustInherit Class PageElement
         ' The page image is shifted so the element's upper-left corner lands at 0,0 of the work
         ' bitmap. Example: a corner at 150,300 draws the page at -150,-300.
         _workCanvas.DrawImage(pageImage, 0 - pt.X, 0 - pt.Y, pageSize.Width, pageSize.Height)
+        _workCanvas.Dispose()
+        canvas.Dispose()
+        pageImage.Dispose()
         Return workBit
 
     End Function
