@@ -77,6 +77,7 @@ Public Class PageLayoutViewer
                     Case Else
                         ctlDefinition.Visible = False
                         ctlCatView.Visible = False
+                        ctlReader.Visible = False
                 End Select
         End Set
     End Property
@@ -141,6 +142,8 @@ Public Class PageLayoutViewer
     
     Private Sub OpenDDItem(ByVal id As Integer)
         Dim ItemNotFound As Boolean
+        Dim shownForm As FormItemTreeNode = _currentForm
+        Dim shownPage As PageItemTreeNode = _currentPage
         ' While an item is being opened, the search is skipped and the flag stays False, so
         ' nothing is opened again.
         If Not _elementSelectingInProgress Then
@@ -166,6 +169,9 @@ Public Class PageLayoutViewer
                 ctlDefinition.Open(id)
             End If
 
+        Else
+            _currentForm = shownForm
+            _currentPage = shownPage
         End If
     End Sub
 
