@@ -30,7 +30,7 @@ Public Class SButton
         End Get
         Set(value As Boolean)
             MyBase.Enabled = value
-            _button.Enabled = Not Me.ReadOnly
+            _button.Enabled = value AndAlso Not Me.ReadOnly
         End Set
     End Property
     Public Overrides Property [ReadOnly] As Boolean
@@ -122,7 +122,9 @@ Public Class SButton
         End If
 
         If drawMode = PageElement.DrawModes.Cursor Then
-            canvas.DrawRectangle(New Pen(ForeColor), ClientAreaRect)
+            Using cursorPen As New Pen(ForeColor)
+                canvas.DrawRectangle(cursorPen, ClientAreaRect)
+            End Using
         End If
     End Sub
 
