@@ -123,6 +123,7 @@ Public Class SCaption
 
 
             _hasColon = value
+            _colonVisible = value
             If _hasColon Then
                 _colonText = ":"
             Else
@@ -218,7 +219,9 @@ Public Class SCaption
                 With _code
                     .X = _label.X + _label.Width + (3 * g_ZoomRatio)
                     .Y = _label.Y
+                    Dim oldFont As Font = .Font
                     .Font = New Font(ZoomFont.Name, ZoomFont.Size * 0.6)
+                    If oldFont IsNot Nothing AndAlso oldFont IsNot .Font Then oldFont.Dispose()
                     .AutoSize = True
                     .PerformLayout(canvas, drawMode)
                 End With
@@ -241,7 +244,9 @@ Public Class SCaption
     Public Overrides Sub Draw(canvas As Graphics, drawMode As PageElement.DrawModes)
         ' The background is filled even when the caption is hidden.
         If Not BackColor = Color.Transparent Then
-            canvas.FillRectangle(New SolidBrush(BackColor), ClientAreaRect)
+            Using backBrush As New SolidBrush(BackColor)
+                canvas.FillRectangle(backBrush, ClientAreaRect)
+            End Using
         End If
         If Visible Then
             PerformLayout(canvas, drawMode)
