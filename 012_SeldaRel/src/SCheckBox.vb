@@ -127,7 +127,7 @@ Public Class SCheckBox
 
         If value = "1" Then
             Checked = True
-        ElseIf String.Compare(value, "True") = 0 Then
+        ElseIf String.Compare(value, "True", True) = 0 Then
             Checked = True
         Else
             Checked = False
@@ -236,7 +236,9 @@ Public Class SCheckBox
 
         If _code.Text.Length > 0 And CodeVisible Then
             ' The code font is rebuilt from the zoomed font at 60%, so it follows zoom changes.
+            Dim oldCodeFont As Font = _code.Font
             _code.Font = New Font(ZoomFont.Name, ZoomFont.Size * 0.6)
+            If oldCodeFont IsNot Nothing AndAlso oldCodeFont IsNot _code.Font Then oldCodeFont.Dispose()
             _code.X = newLoc
             _code.Y = locY
             _code.PerformLayout(canvas, mode)
