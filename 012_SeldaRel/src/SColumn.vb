@@ -90,19 +90,19 @@ Public Class SColumn
 
     Property XML As String
         Set(value As String)
-            _xmlString = value
             ' An empty value only replaces the stored text; the current properties and elements
             ' are kept.
-            If _xmlString.Length > 0 Then
+            If value.Length > 0 Then
                 Try
-                    Clear()
                     Dim XD As New XmlDocument()
                     XD.LoadXml(value)
+                    Clear()
                     Parse(XD.DocumentElement)
                 Catch e As Exception
-
+                    Throw
                 End Try
             End If
+            _xmlString = value
         End Set
         Get
             Return _xmlString
@@ -218,13 +218,12 @@ Public Class SColumn
     Public Sub WriteXML(writer As XmlWriter)
         If _xmlString.Length > 0 Then
             Try
-                Clear()
                 Dim XD As New XmlDocument()
                 XD.LoadXml(_xmlString)
                 CopyXML(XD.DocumentElement, writer)
 
             Catch e As Exception
-
+                Throw
             End Try
         End If
 
