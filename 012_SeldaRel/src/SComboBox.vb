@@ -383,7 +383,7 @@ Public Class SComboBox
             Case PageElement.DrawModes.Cursor
 
                 Dim pn As New Pen(_comboBox.ForeColor)
-                canvas.DrawRectangle(pn, _comboBox.ClientRectangle)
+                canvas.DrawRectangle(pn, _comboBox.Bounds)
                 pn.Dispose()
 
             ' Printing uses the shown text, not the stored value.
@@ -410,7 +410,7 @@ Public Class SComboBox
                 Dim nY = ZoomLocation.Y + ZoomSize.Height - 1
                 ' The line sits one pixel above the bottom edge so it stays inside the field. For
                 ' example, Y=100 with height 20 draws at 119.
-                canvas.DrawLine(New Pen(Color.Black), ZoomLocation.X, nY, ZoomLocation.X + ZoomSize.Width, nY)
+                canvas.DrawLine(Pens.Black, ZoomLocation.X, nY, ZoomLocation.X + ZoomSize.Width, nY)
 
         End Select
 
