@@ -57,6 +57,7 @@ Public Class SImage
         ' Releases the image from an earlier Parse before a new one is loaded.
         If Me.Image IsNot Nothing Then
             Me.Image.Dispose()
+            Me.Image = Nothing
         End If
         For Each attrib As XmlAttribute In xNode.Attributes
             ParseAttribute(attrib.Name, attrib.Value.ToString())
@@ -123,7 +124,9 @@ Public Class SImage
     Public Overrides Sub Draw(canvas As Graphics, drawMode As DrawModes)
         MyBase.Draw(canvas, drawMode)
         If Me.BackColor <> Color.Transparent Then
-            canvas.FillRectangle(New SolidBrush(Me.BackColor), ClientAreaRect)
+            Using br As New SolidBrush(Me.BackColor)
+                canvas.FillRectangle(br, ClientAreaRect)
+            End Using
         End If
         ' An area with zero width or height draws no picture.
         If (Me.Image IsNot Nothing) And ClientAreaRect.Width > 0 And ClientAreaRect.Height > 0 Then
@@ -155,6 +158,7 @@ Public Class SImage
             Dim pn As New Pen(ForeColor, _borderSize * g_ZoomRatio)
             pn.DashStyle = Me.DashStyle
             canvas.DrawRectangle(pn, ClientAreaRect)
+            pn.Dispose()
         End If
     End Sub
 
