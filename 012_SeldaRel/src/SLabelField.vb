@@ -218,9 +218,10 @@ Public Class SfLabel
         End If
         If _drawMode = PageElement.DrawModes.Print Then
             ' MeasureTrailingSpaces makes trailing blanks count, and the huge layout box stops any
-            ' wrapping. The size then matches what DrawString puts on paper.
+            ' wrapping unless the width is fixed, when the text wraps within that width. The size
+            ' then matches what DrawString puts on paper.
             Dim sf As New StringFormat With {.Alignment = StringAlignment.Near, .LineAlignment = StringAlignment.Near, .Trimming = StringTrimming.None, .FormatFlags = StringFormatFlags.MeasureTrailingSpaces}
-            Dim layoutRect As New RectangleF(0, 0, Integer.MaxValue, Integer.MaxValue)
+            Dim layoutRect As New RectangleF(0, 0, If(_fixedWidth, Width, Integer.MaxValue), Integer.MaxValue)
             Dim ranges() As CharacterRange = {New CharacterRange(0, Text.Length)}
             Dim regions() As Region = New Region(0) {}
             sf.SetMeasurableCharacterRanges(ranges)
@@ -291,6 +292,7 @@ Public Class SfLabel
                             sf.LineAlignment = StringAlignment.Far
                     End Select
                     canvas.DrawString(Text, Font, _foreBrush, _clientRect, sf)
+                    sf.Dispose()
                 End If
             Else
                 ' The highlight is only drawn on screen, never on paper.
