@@ -4,7 +4,7 @@ Imports System.Xml
 
 Public Class SLinkLabel
 	Inherits PageElement
-	Private ReadOnly _label As SfLabel
+	Private _label As SfLabel
 
 	Public Sub New(ByVal baseFont As Font, styles As Styles, category As String)
 		MyBase.New(baseFont, styles, category)
@@ -73,7 +73,9 @@ Public Class SLinkLabel
 		' changes take effect.
 		If LayoutComplete = False Then
 			_label.Location = ZoomLocation
+			Dim oldFont As Font = _label.Font
 			_label.Font = TextFont()
+			If oldFont IsNot Nothing AndAlso oldFont IsNot _label.Font Then oldFont.Dispose()
 			_label.AutoSize = True
 			_label.PerformLayout(canvas, drawMode)
 			LayoutComplete = True
@@ -98,6 +100,8 @@ Public Class SLinkLabel
 
 	Public Overrides Sub ChangeCaption(newCaption As String)
 		Text = newCaption
+		_label.Text = newCaption
+		LayoutComplete = False
 	End Sub
 
 	Public Overrides Sub WriteData(xb As DalviZo.DalviZo)
@@ -105,10 +109,17 @@ Public Class SLinkLabel
 	End Sub
 
 	''' <summary>
-	''' The clone shares the same _label instance.
+	''' The clone gets its own _label instance.
 	''' </summary>
 	Public Function Clone() As SLinkLabel
 		Dim lbl As SLinkLabel = Me.MemberwiseClone
+		lbl._label = New SfLabel() With {
+			.Font = TextFont(),
+			.Text = Text,
+			.BackColor = BackColor,
+			.ForeColor = ForeColor
+		}
+		lbl.LayoutComplete = False
 		Return lbl
 	End Function
 End Class
