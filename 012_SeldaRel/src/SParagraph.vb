@@ -157,8 +157,8 @@ Public Class SParagraph
 		End If
 		' A change between draw modes invalidates the cached layout. Otherwise layout runs
 		' only after something has cleared LayoutComplete.
-		If drawMode <> DrawMode Then
-			DrawMode = drawMode
+		If drawMode <> Me.DrawMode Then
+			Me.DrawMode = drawMode
 			LayoutComplete = False
 		End If
 		If LayoutComplete Then Return
@@ -221,11 +221,13 @@ Public Class SParagraph
 	End Property
 
 	Public Overrides Sub Draw(ByVal canvas As Graphics, drawMode As DrawModes)
+		If Visible = False Then Return
 		If BackColor <> Color.Transparent Then
-			canvas.FillRectangle(New SolidBrush(BackColor), ClientAreaRect)
+			Using backBrush As New SolidBrush(BackColor)
+				canvas.FillRectangle(backBrush, ClientAreaRect)
+			End Using
 		End If
 
-		If Visible = False Then Return
 		PerformLayout(canvas, drawMode)
 		' Fixed-size text is clipped to the client area. The clip is always reset afterwards
 		' so later elements draw unclipped.
