@@ -180,7 +180,7 @@ Public Class STextBox
     _units.Clear()
     _hasCaption = False
     _textBox.TextAlign = HorizontalAlignment.Left
-    XMaxLength = Short.MaxValue.ToString
+    _textBox.MaxLength = Short.MaxValue
 
     _textBox.Multiline = False
 
