@@ -28,7 +28,9 @@ Public Class SVerticalLabel
     PerformLayout(canvas, drawMode)
 
     If BackColor <> Color.Transparent Then
-      canvas.FillRectangle(New SolidBrush(BackColor), ClientAreaRect)
+      Using backBrush As New SolidBrush(BackColor)
+        canvas.FillRectangle(backBrush, ClientAreaRect)
+      End Using
     End If
 
     If Text.Length = 0 Then
@@ -62,6 +64,7 @@ Public Class SVerticalLabel
     canvas.TranslateTransform(xx, yy, Drawing2D.MatrixOrder.Append)
 
     canvas.DrawString(Text, ZoomFont, fontBrush, 0, 0)
+    fontBrush.Dispose()
     canvas.Restore(gr_state)
 
     If Not AutoSize Then
