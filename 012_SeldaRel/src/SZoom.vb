@@ -208,6 +208,7 @@ Public Class SZoomPoint
         Set(value As Point)
             _x = value.X
             _y = value.Y
+            BuildZoomLocation()
         End Set
     End Property
 
@@ -333,6 +334,7 @@ Public Class SZoomSize
         Set(ByVal value As Size)
             _width = value.Width
             _height = value.Height
+            BuildZoomSize()
         End Set
     End Property
 
