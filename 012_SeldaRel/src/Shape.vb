@@ -119,7 +119,9 @@ Public Class Shape
 
     Private Sub DrawEllipse(canvas As Graphics)
         If Me.BackColor <> Color.Transparent Then
-            canvas.FillEllipse(New SolidBrush(Me.BackColor), ClientAreaRect)
+            Using brush As New SolidBrush(Me.BackColor)
+                canvas.FillEllipse(brush, ClientAreaRect)
+            End Using
         End If
         If Me.BorderSize > 0 Then
             ' Pen width follows g_ScaleRatio: BorderSize 2 at ratio 1.5 draws a 3-unit outline.
@@ -132,7 +134,9 @@ Public Class Shape
 
     Private Sub DrawRectangle(canvas As Graphics)
         If Me.BackColor <> Color.Transparent Then
-            canvas.FillRectangle(New SolidBrush(Me.BackColor), ClientAreaRect)
+            Using brush As New SolidBrush(Me.BackColor)
+                canvas.FillRectangle(brush, ClientAreaRect)
+            End Using
         End If
         If Me.BorderSize > 0 Then
             Using pen As New Pen(Me.ForeColor, Me.BorderSize * g_ScaleRatio)
