@@ -47,7 +47,7 @@ Public Class Style
       Debug.Assert(xNode1.InnerText IsNot Nothing, "xNode1.InnerText")
       aName = xNode1.Name.Trim
       aValue = xNode1.InnerText.Trim
-      If (aName.Length > 0) And (aValue.Length > 0) Then
+      If (xNode1.NodeType = XmlNodeType.Element) And (aName.Length > 0) And (aValue.Length > 0) Then
         _styleItems.Add(New StyleItem(aName, aValue))
       End If
     Next xNode1
