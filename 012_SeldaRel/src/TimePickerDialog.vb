@@ -15,11 +15,13 @@ Public Class TimePickerDialog
     End Sub
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        AutoValidate = System.Windows.Forms.AutoValidate.Disable
         DialogResult = System.Windows.Forms.DialogResult.Cancel
         Close()
     End Sub
 
     Private Sub TimePickerDialog_Load(sender As Object, e As EventArgs) Handles Me.Load
+        btnCancel.CausesValidation = False
         ' A preset value that fails IsTime is dropped, so the box starts empty.
         If IsTime(SelectedTime) Then
             txtTime.Text = SelectedTime
