@@ -197,7 +197,9 @@ Partial Public Class TitledLabel
         ' but its height still counts.
         PerformLlayout(canvas, drawMode)
         If Me.BackColor <> Drawing.Color.Transparent Then
-            canvas.FillRectangle(New SolidBrush(Me.BackColor), New RectangleF(X, Y, Width, Height))
+            Using xBrush As New SolidBrush(Me.BackColor)
+                canvas.FillRectangle(xBrush, New RectangleF(X, Y, Width, Height))
+            End Using
         End If
         If _title.Text.Length > 0 Then
             _title.Draw(canvas, drawMode)
