@@ -24,7 +24,7 @@ Module Module1
                     End If
                 End If
             Next
-            sw.WriteLine(strHeaders)
+            sw.WriteLine(strHeaders.TrimEnd(","c))
 
             'values
             For j As Integer = 0 To dgv.RowCount - 1
@@ -36,14 +36,14 @@ Module Module1
                         If TypeOf dgv.Rows(j).Cells(i).Value Is Date Then
                             strValues = strValues & """" & CStr(CDate(dgv.Rows(j).Cells(i).Value)) & """"
                         Else
-                            strValues &= QuoteValue(dgv.Rows(j).Cells(i).Value.ToString)
+                            strValues &= QuoteValue(Convert.ToString(dgv.Rows(j).Cells(i).Value))
                         End If
                         If i < dgv.Columns.Count - 1 Then
                             strValues &= ","
                         End If
                     End If
                 Next
-                sw.WriteLine(strValues)
+                sw.WriteLine(strValues.TrimEnd(","c))
             Next
             sw.Flush()
         End Using
