@@ -106,8 +106,9 @@ Public Class ReportCategoryListBox
             ' ClearCategory and AddAPermission read _reportID, so it must be set before they run.
             _reportID = reportID
             ' Replaces rather than merges: all links are removed, then each ticked item is added
-            ' over its own connection. A failed add shows a message and the loop continues.
-            ClearCategory()
+            ' over its own connection. A failed add shows a message and the loop continues; a
+            ' failed clear shows a message and nothing is added over the old links.
+            If Not ClearCategory() Then Return
             For j As Integer = 0 To Me.CheckedItems.Count - 1
                 Dim categoryid As Integer = CType(Me.CheckedItems.Item(j), ItemWithID).ID
                 AddAPermission(categoryid)
@@ -135,7 +136,7 @@ Public Class ReportCategoryListBox
     End Sub
 
 
-    Private Sub ClearCategory()
+    Private Function ClearCategory() As Boolean
         Dim g_Connection As New SqlConnection(g_ConnectionString)
         Try
             Dim command As New SqlCommand("rptsp_ClearAReportCategory", g_Connection)
@@ -144,12 +145,14 @@ Public Class ReportCategoryListBox
             g_Connection.Open()
             command.ExecuteNonQuery()
             command.Dispose()
+            Return True
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Return False
         Finally
             If Not g_Connection Is Nothing Then
                 If g_Connection.State = ConnectionState.Open Then g_Connection.Close()
             End If
         End Try
-    End Sub
+    End Function
 End Class
