@@ -8,6 +8,7 @@ Imports Microsoft.Office.Interop
 
 Public Class SQLReportViewForm
     Private ReadOnly _spParameters As New List(Of ParameterItem)
+    Private _spParametersLoaded As Boolean
     Private _dataSource As DataTable
 
     '''<summary> Script to run for data </summary>
@@ -250,6 +251,7 @@ Public Class SQLReportViewForm
             If _dataSource IsNot Nothing Then _dataSource = Nothing
 
             GetSPParameters()
+            If Not _spParametersLoaded Then Return
 
             Dim conn As New SqlConnection(g_ConnectionString)
             Try
@@ -335,6 +337,7 @@ Public Class SQLReportViewForm
     Private Sub GetSPParameters()
         ' Cleared so a rerun does not add each parameter twice.
         If _spParameters.Count > 0 Then _spParameters.Clear()
+        _spParametersLoaded = False
         Dim conn As New SqlConnection(g_ConnectionString)
 
         Try
@@ -364,6 +367,7 @@ Public Class SQLReportViewForm
 
             reader.Close()
             cmd.Dispose()
+            _spParametersLoaded = True
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
@@ -716,8 +720,9 @@ Public Class SQLReportViewForm
                     returnSql = returnSql.Replace("@StartDate", $"'{_startDate.ToString("yyyy-MM-dd")}'")
                     returnSql = returnSql.Replace("@EndDate", $"'{_endDate.ToString("yyyy-MM-dd")}'")
                     ' Collapses the quotes when the script already wraps a placeholder in quotes:
-                    ' '@StartDate' becomes ''yyyy-MM-dd'' and then 'yyyy-MM-dd'.
-                    returnSql = returnSql.Replace("''", "'")
+                    ' '@StartDate' becomes ''yyyy-MM-dd'' and then 'yyyy-MM-dd'. Other quotes are kept.
+                    returnSql = returnSql.Replace($"''{_startDate.ToString("yyyy-MM-dd")}''", $"'{_startDate.ToString("yyyy-MM-dd")}'")
+                    returnSql = returnSql.Replace($"''{_endDate.ToString("yyyy-MM-dd")}''", $"'{_endDate.ToString("yyyy-MM-dd")}'")
 
                     returnSql = returnSql.Replace(vbCr, " ")
                     returnSql = returnSql.Replace(vbLf, " ")
