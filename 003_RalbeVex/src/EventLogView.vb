@@ -71,10 +71,11 @@ Public Class EventLogView
         id = GetActiveRowID()
         ' GetActiveRowID returns -1 when there is no current row, so no dialog opens.
         If (id > 0) Then
-            Dim dlg As New EventLogDialog
-            dlg.ConnectionString = ConnectionString
-            dlg.EventLogID = id
-            dlg.ShowDialog()
+            Using dlg As New EventLogDialog
+                dlg.ConnectionString = ConnectionString
+                dlg.EventLogID = id
+                dlg.ShowDialog()
+            End Using
         End If
     End Sub
 
