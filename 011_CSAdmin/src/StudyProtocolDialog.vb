@@ -4,13 +4,16 @@ Public Class StudyProtocolDialog
     ''' Name, code or country edits set this. OK saves only when it is True.
     ''' </summary>
     Private _changed As Boolean
+    ' set by UpdateStudyProtocol when the save fails
+    Private _saveFailed As Boolean
     Public Property StudyProtocolID As Integer
 
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
-        ' The dialog result is OK even when the save fails, because UpdateStudyProtocol shows and
-        ' swallows the error.
+        ' UpdateStudyProtocol shows its own errors; if the save fails, the dialog stays open.
         If _changed Then
+            _saveFailed = False
             UpdateStudyProtocol()
+            If _saveFailed Then Return
         End If
         Me.DialogResult = DialogResult.OK
         Close()
@@ -141,6 +144,7 @@ Public Class StudyProtocolDialog
             cmd.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
+            _saveFailed = True
         Finally
             If Not cn Is Nothing AndAlso cn.State = ConnectionState.Open Then
                 cn.Close()
