@@ -106,8 +106,8 @@ Public Class ReportsAccessPermissionsListBox
 			_userID = userID
 			' All existing groups for the user are cleared before the ticked ones are added, so
 			' the saved set matches the ticks. Adding first would let the clear remove the new
-			' rows.
-			DeletePermissions()
+			' rows. If the clear fails, nothing is added over the old groups.
+			If Not DeletePermissions() Then Return
 			Dim i As Integer
 			For i = 0 To Me.CheckedItems.Count - 1 Step 1
 				Dim groupID As Integer = DirectCast(Me.CheckedItems.Item(i), FenraLix.ItemWithID).ID
@@ -137,7 +137,7 @@ Public Class ReportsAccessPermissionsListBox
 		End Try
 	End Sub
 
-	Private Sub DeletePermissions()
+	Private Function DeletePermissions() As Boolean
 		Dim con As New SqlConnection(My.Settings.csConnectionString)
 		Try
 			Dim cmd As New SqlCommand("rptsp_ClearReportUserGroupForAUser", con)
@@ -146,8 +146,10 @@ Public Class ReportsAccessPermissionsListBox
 			con.Open()
 			cmd.ExecuteNonQuery()
 			cmd.Dispose()
+			Return True
 		Catch ex As Exception
 			MsgBox(ex.Message, MsgBoxStyle.Critical)
+			Return False
 		Finally
 			If Not con Is Nothing Then
 				If con.State = ConnectionState.Open Then
@@ -155,6 +157,6 @@ Public Class ReportsAccessPermissionsListBox
 				End If
 			End If
 		End Try
-	End Sub
+	End Function
 #End Region
 End Class
