@@ -45,6 +45,9 @@ Public Class PageItemTreeNode
                     reader.Close()
                 End Using
             Catch sqex As SqlException
+                Me.Nodes.Clear()
+                Dim retryDummyNode As New FakeChildNode(Me)
+                MessageBox.Show(sqex.Message, Me.PageName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 If cn.State = ConnectionState.Open Then cn.Close()
             End Try

@@ -216,7 +216,7 @@ Public Class PageLayoutViewer
         End If
         Dim pgElement As DataItemTreeNode
 
-        For Each pgElement In pageNode.Nodes
+        For Each pgElement In pageNode.Nodes.OfType(Of DataItemTreeNode)()
             If pgElement.ID = itemID Then
                 ' Selecting the node raises AfterSelect, which opens the item through
                 ' OpenSelectedDDItem.
