@@ -475,9 +475,11 @@ Public Class SingleChoice
         Next
 
         ' Plain inner text is the last source for the answer texts. It is used only when neither a
-        ' Texts attribute nor a child element supplied them.
-        If _texts.Length = 0 AndAlso Not xNode.InnerText Is Nothing AndAlso Not xNode.InnerText.StartsWith("<") Then
-            _texts = xNode.InnerText
+        ' Texts attribute nor a child element supplied them. The text of child elements is not part
+        ' of it.
+        Dim ownText As String = String.Concat(xNode.ChildNodes.OfType(Of System.Xml.XmlText)().Select(Function(n) n.Value))
+        If _texts.Length = 0 AndAlso Not ownText.StartsWith("<") Then
+            _texts = ownText
         End If
 
         MyBase.PostParse()
