@@ -63,6 +63,7 @@ Public Class SDataRow
     ''' </summary>
     Public Sub ParseDataRow(xNode As Xml.XmlNode)
         For Each node As Xml.XmlNode In xNode.ChildNodes()
+            If node.NodeType <> Xml.XmlNodeType.Element Then Continue For
             Dim result As SDataElement = GetElement(node.Name)
             If result IsNot Nothing Then result.Value = node.InnerText
         Next
