@@ -121,6 +121,27 @@ Public Class CRFTests
     End Sub
 
     <Fact>
+    Public Sub TickingEveryItemMarksTheFormReviewComplete()
+        Exec("DELETE FROM FormDataReview WHERE FormID = @p0", ReviewFormID)
+        Exec("DELETE FROM FormDataReviewStatus WHERE FormID = @p0", ReviewFormID)
+        Dim map As New FormMapView With {.FormName = "Baseline", .DataSource = OpenForm(1, "").DataSource}
+        Using host As New Form()
+            host.Controls.Add(map)
+            host.Show()
+            map.OpenFormReview(ReviewFormID, 1)
+            Dim groups = DirectCast(map.Controls.Find("ctlDocTree", True)(0), TreeView).Nodes(0).Nodes.Cast(Of TreeNode)()
+            For Each item In groups.SelectMany(Function(g) g.Nodes.Cast(Of TreeNode)()).ToList()
+                item.Checked = True
+            Next
+            map.SaveFormReviewData()
+        End Using
+        Dim complete = CBool(Exec("SELECT Complete FROM FormDataReviewStatus WHERE FormID = @p0", ReviewFormID))
+        Exec("DELETE FROM FormDataReview WHERE FormID = @p0", ReviewFormID)
+        Exec("DELETE FROM FormDataReviewStatus WHERE FormID = @p0", ReviewFormID)
+        Assert.True(complete, "every item ticked, but the form's review is not stored as complete")
+    End Sub
+
+    <Fact>
     Public Sub DictionaryItemIsAddedFoundByItsCodeAndDeleted()
         Exec("DELETE FROM DDLookup WHERE ItemID IN (SELECT ID FROM DDItem WHERE CCode = @p0)", NewCode)
         Exec("DELETE FROM DDItem WHERE CCode = @p0", NewCode)

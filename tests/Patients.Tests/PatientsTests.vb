@@ -231,6 +231,9 @@ DELETE FROM SystemUser WHERE UserID = @u; DELETE FROM Person WHERE PersonID = @u
                 Assert.Equal(PatientExplorer.PTFormAdaptor.FormOpenResults.NoAccessPermission,
                              adaptor.Open(0, caseID, 6, formID, "Implant", False, False, 1, "GEN", "General Hospital"))
                 Assert.Equal("", adaptor.ReadFormData(formID))
+                ' The Q&A viewer's overload, by form ID alone.
+                Assert.Equal(PatientExplorer.PTFormAdaptor.FormOpenResults.NoAccessPermission,
+                             New PatientExplorer.PTFormAdaptor().Open(formID))
             End Sub))
     End Sub
 
@@ -324,6 +327,24 @@ DELETE FROM SystemUser WHERE UserID = @u; DELETE FROM Person WHERE PersonID = @u
                 Assert.Equal(1, CInt(Scalar("SELECT AnswerTypeID FROM QAAnswer a JOIN QAQuestion q ON q.QuestionID = a.QuestionID WHERE q.FormID = @p0", formID)))
                 Assert.Equal(before, Viewer.Populate())
             End Sub))
+    End Sub
+
+    ''' <summary>
+    ''' The my-patients search box matches the start of the abbreviation, taking a typed wildcard as a plain character.
+    ''' </summary>
+    <Fact>
+    Public Sub MyPatientsSearchTakesAWildcardAsPlainText()
+        AddPatient("T14W", "T14W")
+        ' Without NoDialogs: the form itself must stay open for its grid to fill.
+        Using f As New PatientExplorer.MyPatientsForm With {.UserID = Admin}
+            f.Show()
+            Dim box = CType(f.Controls.Find("ToolStrip1", True)(0), ToolStrip).Items("SearchToolStripTextBox")
+            Dim grid = CType(f.Controls.Find("DataGridView1", True)(0), DataGridView)
+            box.Text = "T14W"
+            Assert.Equal(1, grid.Rows.Count)
+            box.Text = "T1*W"
+            Assert.Equal(0, grid.Rows.Count)
+        End Using
     End Sub
 
     Private Shared Function LastFileNo(caseTypeID As Integer) As Integer
