@@ -54,6 +54,19 @@ Public Class DorriTecTests
     End Sub
 
     <Fact>
+    Public Sub SqlReportKeepsEscapedQuotesOfItsScript()
+        ' Only the quotes doubled around a placeholder collapse; the script's own escaped quote stays.
+        Dim sql = BuildSQL("SELECT * FROM Visits WHERE Note <> 'O''Brien' AND VisitDate > '@StartDate'", "",
+                           Sub(dialog)
+                               CType(dialog.Controls.Find("rbtnSpecifyDate", True)(0), RadioButton).Checked = True
+                               CType(dialog.Controls.Find("dtpStart", True)(0), DateTimePicker).Value = #2026-01-05#
+                               CType(dialog.Controls.Find("dtpEnd", True)(0), DateTimePicker).Value = #2026-02-10#
+                               Click(dialog, "btnOK")
+                           End Sub)
+        Assert.Equal("SELECT * FROM Visits WHERE Note <> 'O''Brien' AND VisitDate > '2026-01-05'", sql)
+    End Sub
+
+    <Fact>
     Public Sub SqlReportGetsTheChosenHospitals()
         ' The hospitals offered are those of rptsp_GetReportInstitutions; choosing all of them puts each ID in.
         Dim ids As New List(Of String)

@@ -127,6 +127,18 @@ Public Class FenraLixTests
     End Sub
 
     <Fact>
+    Public Sub DatePickerKeepsUnknownChosenInItsCalendar()
+        Dim picker As New DatePicker() With {.AllowUnknown = True}
+        Using f = Host(picker)
+            ' Unknown chosen in the calendar is the value, and it passes validation.
+            Dim pick = Sub(cal As Form) CType(cal.Controls("lblUnknown"), Button).PerformClick()
+            Assert.Single(Dialogs(Sub() Raise(picker.Controls("Button1"), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)), answer:=pick))
+            Assert.Equal("Unknown", picker.Text)
+            Assert.Empty(Dialogs(Sub() Assert.True(f.ValidateChildren(ValidationConstraints.None))))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OptionBoxSetsItsValueFromItsList()
         Dim box As New OptionBox()
         box.ChoiceItems.Add(New ChoiceItem("Alpha", "A"))

@@ -99,6 +99,23 @@ Public Class MedsDataSetTests
         host.Close()
     End Sub
 
+    <Fact>
+    Public Sub StopReasonKeepsItsStoredReasonAndDetailWhenItLoads()
+        ' The dialogs set the stored reason before the control's own Load builds its choice lists.
+        g_ConnectionString = Server & "CSPS_Training"
+        Dim reason As New StopReason() With {.Value = "Adverse effects - skin-rash"}
+        Dim changed As Integer
+        AddHandler reason.ValueChanged, Sub() changed += 1
+        Dim host As New Form()
+        host.Controls.Add(reason)
+        host.Show()
+        Application.DoEvents()
+        Assert.Equal("Adverse effects - skin-rash", reason.Value)
+        Assert.Equal("skin-rash", reason.ctlSpecify.Value)
+        Assert.Equal(0, changed)
+        host.Close()
+    End Sub
+
     ''' <summary>
     ''' Runs the action and answers the dialog of type T it opens: fills it in and closes it with
     ''' OK. Any other window that opens is closed and fails the test.
