@@ -31,6 +31,14 @@ Public Class DalviZoTests
     End Sub
 
     <Fact>
+    Public Sub FieldRegisteredAsEnabledIsEnabled()
+        ' FormMapView flags an empty field only when it is enabled.
+        Dim form As New DalviZo()
+        form.AddElement("Vitals", "Vital signs", "Weight", False, True, "V001", "Weight", "", "txtWeight", False, 1, "Numeric")
+        Assert.True(form.GetElementByCode("Vitals", "Vital signs", "V001").Enabled)
+    End Sub
+
+    <Fact>
     Public Sub PatientInfoHidesIdentifyingFieldsUnlessTheViewerMaySeeThem()
         Dim patient As New PatientInfoDataGroup()
         patient.LastName = "Doe"

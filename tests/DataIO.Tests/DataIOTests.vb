@@ -223,6 +223,31 @@ Public Class DataIOTests
     End Sub
 
     <Fact>
+    Public Sub SyncKeepsTheWorkingDictionaryWhenProdsPageLayoutsCannotBeRead()
+        Dim asm = GetType(LanleTo.CRFSync).Assembly
+        Dim settings = CType(asm.GetType("LanleTo.My.MySettings").GetProperty("Default", BindingFlags.Public Or BindingFlags.Static).GetValue(Nothing), Configuration.ApplicationSettingsBase)
+        Dim prod = CStr(settings("ProdConnectionString"))
+        ' A scratch copy stands in for Prod: its CRF is newer, but its page layouts cannot be read.
+        Exec(Imported, "UPDATE CRF SET LastUpdateDate = '2030-01-01' WHERE ID = 1")
+        Exec(Imported, "DROP PROCEDURE usp_GetAllPageLayouts")
+        Exec(Source, "UPDATE CRF SET LastUpdateDate = '2000-01-01' WHERE ID = 1")
+        Dim layouts = CInt(Exec(Source, "SELECT COUNT(*) FROM DDPageLayout"))
+        asm.GetType("LanleTo.Globals").GetField("g_ConnectionString").SetValue(Nothing, Source)
+        settings("ProdConnectionString") = Imported
+        Try
+            WithModals(Sub() Call New LanleTo.CRFSync().Sync(),
+                       Function(f)
+                           f.DialogResult = DialogResult.OK
+                           Return Texts(f).Contains("usp_GetAllPageLayouts")
+                       End Function)
+        Finally
+            settings("ProdConnectionString") = prod
+        End Try
+        Assert.True(layouts > 0)
+        Assert.Equal(layouts, CInt(Exec(Source, "SELECT COUNT(*) FROM DDPageLayout")))
+    End Sub
+
+    <Fact>
     Public Sub AFileThatIsNotAPatientFileIsRefusedAndABackupWithoutItsTablesRestoresNothing()
         Dim notPatient = Path.GetTempFileName()
         File.WriteAllText(notPatient, "not a patient file")

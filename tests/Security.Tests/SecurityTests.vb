@@ -191,6 +191,14 @@ INSERT INTO UserInstitution (UserID, InstitutionID) VALUES (@t13, 1), (@t13, 2);
         Assert.Equal(2, again.AccessibleInstitutions.Count)
     End Sub
 
+    <Fact>
+    Public Sub SecondLogonOnTheSameObjectKeepsItsInstitutions()
+        ' The program keeps one CSSecurity (g_Security) and logs on with it again.
+        Dim sec As CSSecurity = LogOn(TestUser, AdminPassword)
+        Assert.Equal(CSSecurity.LogonResults.Succeed, Authenticate(sec, TestUser, AdminPassword))
+        Assert.Equal(2, sec.AccessibleInstitutions.Count)
+    End Sub
+
     Private Class TestUserNameBox
         Inherits RalbeVex.UserNameBox
         Public Sub GetFocus()
