@@ -16,7 +16,7 @@ ALTER TABLE Person
     ADD COLUMN Phone VARCHAR(50) NULL,
     ADD COLUMN EMail VARCHAR(200) NULL,
     ADD COLUMN AddressLock BOOLEAN NOT NULL DEFAULT FALSE;
--- Persons added in the tools get ids above 1000 (ToolsList removes only those from a person group).
+-- Persons added in the tools get ids above 1000.
 ALTER TABLE Person AUTO_INCREMENT = 1001;
 
 ALTER TABLE Institution
@@ -44,7 +44,7 @@ CREATE TABLE PersonGroupMember (
     PRIMARY KEY (PersonGroupID, PersonID)
 );
 
--- The studies (case types); issue 14's seed fills them.
+-- The studies (case types); db/seed/060_patients.sql and 070_crf.sql fill them.
 CREATE TABLE CaseType (
     CaseTypeID SMALLINT NOT NULL PRIMARY KEY,
     CaseTypeName VARCHAR(200) NOT NULL,
