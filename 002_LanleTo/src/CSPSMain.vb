@@ -220,7 +220,7 @@ Public Class CSPSMain
         ' Five slots, 0 to 4. Slots 3 and 4 stay Nothing for lower user types, and the whole
         ' array, including Nothing entries, is passed to Items.Add. Index 0 is the patient
         ' explorer (image 7) and index 2 is QA (image 8); both are selected by index below.
-        Dim dbItems(4) As ButtonListBarItem
+        Dim barItems(4) As ButtonListBarItem
 
         ' Stop first so that the logon runs only once.
         Me.tmrStart.Stop()
@@ -229,18 +229,18 @@ Public Class CSPSMain
             m_toolTip = New ToolTip()
             Me.barMain.ToolTip = m_toolTip
             Me.barMain.ImageList = Me.ilsIcons32
-            dbItems(0) = New ButtonListBarItem(My.Resources.A006, 7, My.Resources.A007)
-            dbItems(1) = New ButtonListBarItem(My.Resources.A008, 0, My.Resources.A009)
-            dbItems(2) = New ButtonListBarItem(My.Resources.A019, 8, My.Resources.A020)
+            barItems(0) = New ButtonListBarItem(My.Resources.A006, 7, My.Resources.A007)
+            barItems(1) = New ButtonListBarItem(My.Resources.A008, 0, My.Resources.A009)
+            barItems(2) = New ButtonListBarItem(My.Resources.A019, 8, My.Resources.A020)
             ' This relies on UserTypes being ordered numerically. Tier2DM and above get slots 3
             ' and 4. ClinicalSupervisor up to Tier2DM gets only slot 4.
             If g_Security.UserType >= UID.UserTypes.Tier2DM Then
-                dbItems(3) = New ButtonListBarItem(My.Resources.A010, 4, My.Resources.A011)
-                dbItems(4) = New ButtonListBarItem(My.Resources.A012, 5, My.Resources.A013)
+                barItems(3) = New ButtonListBarItem(My.Resources.A010, 4, My.Resources.A011)
+                barItems(4) = New ButtonListBarItem(My.Resources.A012, 5, My.Resources.A013)
                 Me.mnuDataDictionary.Visible = True
                 Me.mnuHSp01.Visible = True
             ElseIf g_Security.UserType >= UID.UserTypes.ClinicalSupervisor Then
-                dbItems(4) = New ButtonListBarItem(My.Resources.A012, 5, My.Resources.A013)
+                barItems(4) = New ButtonListBarItem(My.Resources.A012, 5, My.Resources.A013)
                 Me.mnuDataDictionary.Visible = True
                 Me.mnuHSp01.Visible = True
             Else
@@ -248,7 +248,7 @@ Public Class CSPSMain
                 Me.mnuHSp01.Visible = False
 
             End If
-            Me.barMain.Items.Add(dbItems)
+            Me.barMain.Items.Add(barItems)
 
 
             ' These globals are set only after a successful logon. Every later menu handler reads
@@ -759,14 +759,14 @@ Public Class CSPSMain
 
     Private Function GetExternalIp() As String
         Try
-            Dim strHostName As String = String.Empty
+            Dim externalIp As String = String.Empty
             Dim wc = New WebClient()
 
-            strHostName = wc.DownloadString(My.Settings.ExternalIpUrl)
+            externalIp = wc.DownloadString(My.Settings.ExternalIpUrl)
             ' Take the first dotted-quad in the response. No match throws, and that exception is
             ' shown and turned into "".
-            strHostName = New Regex("\d{1,3}\.\d{1,3}\.\d{1,3}\.\d{1,3}").Matches(strHostName)(0).ToString()
-            Return strHostName
+            externalIp = New Regex("\d{1,3}\.\d{1,3}\.\d{1,3}\.\d{1,3}").Matches(externalIp)(0).ToString()
+            Return externalIp
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try

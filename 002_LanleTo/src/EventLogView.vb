@@ -178,10 +178,10 @@ Public Class EventLogView
         Dim selID As Integer = GetActiveRowID()
         If selID <= 0 Then Return
 
-        Using LogID As New EventLogDialog()
-            LogID.EventLogID = selID
-            LogID.LanguageID = LanguageID
-            LogID.ShowDialog()
+        Using dlg As New EventLogDialog()
+            dlg.EventLogID = selID
+            dlg.LanguageID = LanguageID
+            dlg.ShowDialog()
         End Using
     End Sub
 
@@ -195,7 +195,7 @@ Public Class EventLogView
         Return CType(CType(dgvItems.CurrentRow.DataBoundItem, DataRowView).Row("EventLogID"), Integer)
     End Function
 
-    Private Sub dgvPersonel_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvItems.CellDoubleClick
+    Private Sub dgvItems_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvItems.CellDoubleClick
         OpenEventLog()
     End Sub
 

@@ -47,20 +47,20 @@ Public Class LoggedTime
 
 #Region "Events"
     Private Sub btnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
-        Using eventDs As New EventDateDialog()
-            eventDs.LogTimeType = SelectedIndex
+        Using dlg As New EventDateDialog()
+            dlg.LogTimeType = SelectedIndex
             If SelectedIndex = LoggedTimeTypes.Custom Then
-                eventDs.StartDate = StartDate
-                eventDs.EndDate = EndDate
+                dlg.StartDate = StartDate
+                dlg.EndDate = EndDate
             End If
 
-            If eventDs.ShowDialog = Windows.Forms.DialogResult.OK Then
-                _selectedIndex = eventDs.LogTimeType
+            If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
+                _selectedIndex = dlg.LogTimeType
 
-                If eventDs.LogTimeType = LoggedTimeTypes.Custom Then
+                If dlg.LogTimeType = LoggedTimeTypes.Custom Then
                     ' The stored dates change only for Custom; other choices keep the previous dates.
-                    _StartDate = eventDs.StartDate
-                    _EndDate = eventDs.EndDate
+                    _StartDate = dlg.StartDate
+                    _EndDate = dlg.EndDate
                 End If
 
                 PopulateTimeName()

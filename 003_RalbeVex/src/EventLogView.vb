@@ -140,7 +140,7 @@ Public Class EventLogView
         Me.PopulateEventLogs()
     End Sub
 
-    Private Sub dgvPersonel_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvItems.CellDoubleClick
+    Private Sub dgvItems_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvItems.CellDoubleClick
         Me.OpenEventLog()
     End Sub
 End Class

@@ -92,7 +92,7 @@ Friend Class PickupPatientDialog
         Me.Close()
     End Sub
 
-    Private Sub dgvPersonel_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles PTDemographicsDataGridView.CellDoubleClick
+    Private Sub PTDemographicsDataGridView_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles PTDemographicsDataGridView.CellDoubleClick
         ' RowIndex is -1 for the header row, so double-clicking a header does not confirm.
         If e.RowIndex >= 0 Then
             DialogResult = DialogResult.OK

@@ -432,7 +432,7 @@ Friend Class ToolsList
         LocalizeDataGrid()
     End Sub
 
-    Private Sub dgvPersonel_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvItems.CellDoubleClick
+    Private Sub dgvItems_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvItems.CellDoubleClick
         ' RowIndex is -1 on the column header row.
         If e.RowIndex >= 0 Then
             Select Case _type

@@ -5,21 +5,21 @@ Imports System.Data.SqlClient
 ''' </summary>
 <Serializable> Public Class CRFItemTreeNode
     Inherits TreeNode
-    Private ReadOnly _parentNode As TreeView
+    Private ReadOnly _treeView As TreeView
     Public Property CRFID As Integer
     Public Property CRFName As String
     Public Property Version As String
-    Public Sub New(ByVal parentNode As TreeView, crfID As Integer, itemName As String,
+    Public Sub New(ByVal treeView As TreeView, crfID As Integer, itemName As String,
                    name As String, version As String)
         MyBase.New(itemName)
         Me.ImageIndex = 0
         Me.SelectedImageIndex = 1
 
-        _parentNode = parentNode
+        _treeView = treeView
         Me.CRFID = crfID
         Me.CRFName = name
         Me.Version = version
-        _parentNode.Nodes.Add(Me)
+        _treeView.Nodes.Add(Me)
         ' Loaded stays False while the first child is a FakeChildNode.
         Dim childNode As New FakeChildNode(Me)
 

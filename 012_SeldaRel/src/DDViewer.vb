@@ -141,7 +141,7 @@ Public Class DDViewer
         Exit Sub
 
     End Sub
-    Private Sub ctlDefinition_ItemMoved(sender As Object, e As EventArgs) Handles ctlDefinition.ItemDeleted
+    Private Sub ctlDefinition_ItemDeleted(sender As Object, e As EventArgs) Handles ctlDefinition.ItemDeleted
         RefreshTree()
 
     End Sub

@@ -109,26 +109,26 @@ Partial Public Class DateBox
     End Sub
 
     Private Sub btnDatePicker_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDatePicker.Click
-        Dim dt As New DatePickerDialog
+        Dim dlg As New DatePickerDialog
         If IsDate(Me.Text) Then
-            dt.SelectedDate = CDate(Me.Text)
+            dlg.SelectedDate = CDate(Me.Text)
         Else
-            dt.SelectedDate = Date.Today
+            dlg.SelectedDate = Date.Today
         End If
-        dt.StartPosition = FormStartPosition.Manual
+        dlg.StartPosition = FormStartPosition.Manual
         ' The popup opens below the box when its screen position is in the upper half of the screen,
         ' and above it otherwise.
         If Me.PointToScreen(Point.Empty).Y < (My.Computer.Screen.Bounds.Height / 2) Then
-            dt.Location = Me.PointToScreen(New Point(0, Me.Height))
+            dlg.Location = Me.PointToScreen(New Point(0, Me.Height))
         Else
-            dt.Location = Me.PointToScreen(New Point(0, -dt.Height))
+            dlg.Location = Me.PointToScreen(New Point(0, -dlg.Height))
         End If
-        If dt.ShowDialog = DialogResult.OK Then
+        If dlg.ShowDialog = DialogResult.OK Then
             ' This goes through the Text setter, so the picked date is shown in the display
             ' Format.
-            Me.Text = dt.SelectedDate.ToString
+            Me.Text = dlg.SelectedDate.ToString
         End If
-        dt.Dispose()
+        dlg.Dispose()
     End Sub
 
     Private Sub DateBox_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize

@@ -115,7 +115,7 @@ Public Class PageLayoutViewer
     End Sub
 
 
-    Private Sub ctlDefinition_ItemMoved(ByVal sender As Object, ByVal e As System.EventArgs) Handles ctlDefinition.ItemDeleted
+    Private Sub ctlDefinition_ItemDeleted(ByVal sender As Object, ByVal e As System.EventArgs) Handles ctlDefinition.ItemDeleted
         RefreshTree()
 
     End Sub
