@@ -24,7 +24,7 @@ Public Class EventLogFilter
     Public Event MoveNext As EventHandler
     Public Event MoveLast As EventHandler
 
-    Private _conectionString As String = ""
+    Private _connectionString As String = ""
     ''' <summary>
     ''' While True, control changes do not start tmrRefresh, so code that fills or sets several
     ''' controls does not trigger a search per change.
@@ -46,7 +46,7 @@ Public Class EventLogFilter
 
     Property ConnectionString As String
         Get
-            Return _conectionString
+            Return _connectionString
         End Get
         Set(value As String)
             ' Set before PopulateControls, so the SelectedIndex changes it causes do not start the
@@ -55,8 +55,8 @@ Public Class EventLogFilter
             ' A Nothing value is ignored. Setting the same string again neither refills the lists
             ' nor rebuilds the condition.
             If Not value Is Nothing Then
-                If _conectionString <> value Then
-                    _conectionString = value
+                If _connectionString <> value Then
+                    _connectionString = value
                     PopulateControls()
                     BuildSearchCondition()
                 End If

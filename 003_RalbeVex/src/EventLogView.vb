@@ -6,20 +6,20 @@ Imports System.Data.SqlClient
 ''' that entry in a dialog.
 ''' </summary>
 Public Class EventLogView
-    Private _conectionString As String = ""
+    Private _connectionString As String = ""
     Private _init As Boolean
     Private _dataSource As DataTable
 
     Public Property ConnectionString() As String
         Get
-            Return (_conectionString)
+            Return (_connectionString)
         End Get
         Set(ByVal Value As String)
             _init = True
             ' A null value is ignored, and setting the same string again does not reload the grid.
             If (Not Value Is Nothing) Then
-                If (_conectionString <> Value) Then
-                    _conectionString = Value
+                If (_connectionString <> Value) Then
+                    _connectionString = Value
                     ctlFilter.ConnectionString = Value
                     PopulateEventLogs()
                 End If

@@ -804,14 +804,14 @@ Public Class DataFormWindow
     Private Function Submit() As Boolean
         ' HomeInstitutionID is narrowed with CShort and throws OverflowException outside the Short
         ' range.
-        Dim reault As Boolean = _dataForm.Submit(g_ConnectionString, g_UserInfo.UserID, CShort(g_UserInfo.HomeInstitutionID))
+        Dim result As Boolean = _dataForm.Submit(g_ConnectionString, g_UserInfo.UserID, CShort(g_UserInfo.HomeInstitutionID))
         'If the data is saved
-        If reault Then
+        If result Then
             g_FormInfo.FormID = _dataForm.FormID
         End If
 
 
-        Return reault
+        Return result
     End Function
 
     Private Sub tsbtnAttachDoc_Click(sender As Object, e As EventArgs) Handles tsbtnAttachDoc.Click

@@ -144,15 +144,15 @@ Public Class QAQuestionItem
 
     Private Sub txtChat_KeyUp(sender As Object, e As KeyEventArgs) Handles txtChat.KeyUp
         If e.KeyCode = Keys.Enter Then
-            AddAConverisation()
+            AddAConversation()
         End If
     End Sub
 
     Private Sub btnAdd_Click(sender As Object, e As EventArgs) Handles btnAdd.Click
-        AddAConverisation()
+        AddAConversation()
     End Sub
 
-    Private Sub AddAConverisation()
+    Private Sub AddAConversation()
         Dim answer As String = txtChat.Text.Trim()
         If answer.Length > 0 Then
             Dim answerID As Integer = AddAnswer(answer)

@@ -241,7 +241,7 @@ Friend Class ClinicDocumentTree
 				Case PTFolderProperties.FolderTypes.Institution ' add cases
 					PopulateInstitutionCases(p.InstitutionID, p.IsOpenCase, node, p.InstitutionInfo)
 				Case PTFolderProperties.FolderTypes.PtCase 'add case multiple form folder
-					PoulateCaseMultipleFormFolder(p.CaseType, p.CaseID, p.InstitutionID, p.IsOpenCase, node, p.InstitutionInfo)
+					PopulateCaseMultipleFormFolder(p.CaseType, p.CaseID, p.InstitutionID, p.IsOpenCase, node, p.InstitutionInfo)
 			End Select
 			' The tag is rewritten with ChildLoaded set, so the node's tag string changes after
 			' its first expansion. Any tag used for SearchNode must account for this.
@@ -353,7 +353,7 @@ Friend Class ClinicDocumentTree
 
 	End Sub
 
-	Private Sub PoulateCaseMultipleFormFolder(ByVal caseTypeID As Int16, ByVal caseID As Integer, ByVal institutionID As Int16, ByVal IsOpenCase As Boolean, _
+	Private Sub PopulateCaseMultipleFormFolder(ByVal caseTypeID As Int16, ByVal caseID As Integer, ByVal institutionID As Int16, ByVal IsOpenCase As Boolean, _
 	 ByVal parentNode As TreeNode, ByVal institutionInfo As String)
 		Dim con As SqlClient.SqlConnection = New SqlClient.SqlConnection(g_ConnectionString)
 

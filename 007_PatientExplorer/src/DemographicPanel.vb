@@ -23,7 +23,7 @@ Friend Class DemographicPanel
     ''' One data object is reused for every patient; OpenPatientID reloads it and Save writes back
     ''' into it.
     ''' </summary>
-    Private ReadOnly _ptDataSouce As New PtDataAdaptor.PTDemographics
+    Private ReadOnly _ptDataSource As New PtDataAdaptor.PTDemographics
 
 #End Region
 
@@ -44,8 +44,8 @@ Friend Class DemographicPanel
             If value IsNot Nothing Then
                 id = value
             End If
-            _ptDataSouce.Identifier = id
-            Me.IdentifierTextBox.Text = _ptDataSouce.Identifier
+            _ptDataSource.Identifier = id
+            Me.IdentifierTextBox.Text = _ptDataSource.Identifier
         End Set
     End Property
 
@@ -90,34 +90,34 @@ Friend Class DemographicPanel
 
             If (patientID > 0) Then
 
-                _ptDataSouce.OpenPatient(patientID, g_ConnectionString, g_UserID, g_HomeInstitutionID)
+                _ptDataSource.OpenPatient(patientID, g_ConnectionString, g_UserID, g_HomeInstitutionID)
                 Me.IsNew = False
 
             Else
 
-                _ptDataSouce.AddNewPatient(g_HomeInstitutionID)
+                _ptDataSource.AddNewPatient(g_HomeInstitutionID)
                 Me.IsNew = True
 
             End If
 
-            Me.LastNameTextBox.Text = _ptDataSouce.LastName
-            Me.FirstNameTextBox.Text = _ptDataSouce.FirstName
-            Me.MiddleNameTextBox.Text = _ptDataSouce.MiddleName
-            Me.FullNameTextBox.Text = _ptDataSouce.FullName
-            Me.SexOptions.Value = _ptDataSouce.Sex
-            Me.BirthDateDateTimePicker.Text = _ptDataSouce.BirthDate
-            Me.StreetTextBox.Text = _ptDataSouce.Street
-            Me.CityTextBox.Text = _ptDataSouce.City
-            Me.ProvinceTextBox.Text = _ptDataSouce.Province
-            Me.CountryTextBox.Text = _ptDataSouce.Country
-            Me.PostalCodeTextBox.Text = _ptDataSouce.PostalCode
-            Me.HomePhoneTextBox.Text = _ptDataSouce.HomePhone
-            Me.WorkPhoneTextBox.Text = _ptDataSouce.WorkPhone
-            Me.CellPhoneTextBox.Text = _ptDataSouce.CellPhone
-            Me.EMailTextBox.Text = _ptDataSouce.Email
-            Me.IdentifierTextBox.Text = _ptDataSouce.Identifier
-            Me.PatientAbbrevTextbox.Text = _ptDataSouce.PatientAbbrev
-            Me.FileNoTextbox.Text = _ptDataSouce.FileNo
+            Me.LastNameTextBox.Text = _ptDataSource.LastName
+            Me.FirstNameTextBox.Text = _ptDataSource.FirstName
+            Me.MiddleNameTextBox.Text = _ptDataSource.MiddleName
+            Me.FullNameTextBox.Text = _ptDataSource.FullName
+            Me.SexOptions.Value = _ptDataSource.Sex
+            Me.BirthDateDateTimePicker.Text = _ptDataSource.BirthDate
+            Me.StreetTextBox.Text = _ptDataSource.Street
+            Me.CityTextBox.Text = _ptDataSource.City
+            Me.ProvinceTextBox.Text = _ptDataSource.Province
+            Me.CountryTextBox.Text = _ptDataSource.Country
+            Me.PostalCodeTextBox.Text = _ptDataSource.PostalCode
+            Me.HomePhoneTextBox.Text = _ptDataSource.HomePhone
+            Me.WorkPhoneTextBox.Text = _ptDataSource.WorkPhone
+            Me.CellPhoneTextBox.Text = _ptDataSource.CellPhone
+            Me.EMailTextBox.Text = _ptDataSource.Email
+            Me.IdentifierTextBox.Text = _ptDataSource.Identifier
+            Me.PatientAbbrevTextbox.Text = _ptDataSource.PatientAbbrev
+            Me.FileNoTextbox.Text = _ptDataSource.FileNo
             ' Loading text into the box does not raise Validated, so the postal code box is given
             ' the country here.
             Me.PostalCodeTextBox.Country = CountryTextBox.Text.Trim
@@ -137,28 +137,28 @@ Friend Class DemographicPanel
 
         If PerformValidating() And RequiredFieldsCompleted Then
 
-            _ptDataSouce.LastName = Me.LastNameTextBox.Text
-            _ptDataSouce.FirstName = Me.FirstNameTextBox.Text
-            _ptDataSouce.MiddleName = Me.MiddleNameTextBox.Text
-            _ptDataSouce.FullName = Me.FullNameTextBox.Text
-            _ptDataSouce.Sex = Me.SexOptions.Value
-            _ptDataSouce.BirthDate = Me.BirthDateDateTimePicker.Text
-            _ptDataSouce.Street = Me.StreetTextBox.Text
-            _ptDataSouce.City = Me.CityTextBox.Text
-            _ptDataSouce.Province = Me.ProvinceTextBox.Text
-            _ptDataSouce.Country = Me.CountryTextBox.Text
-            _ptDataSouce.PostalCode = Me.PostalCodeTextBox.Text
-            _ptDataSouce.HomePhone = Me.HomePhoneTextBox.Text
-            _ptDataSouce.WorkPhone = Me.WorkPhoneTextBox.Text
-            _ptDataSouce.CellPhone = Me.CellPhoneTextBox.Text
-            _ptDataSouce.Email = Me.EMailTextBox.Text
-            _ptDataSouce.Identifier = Me.IdentifierTextBox.Text
-            _ptDataSouce.PatientAbbrev = Me.PatientAbbrevTextbox.Text
-            _ptDataSouce.FileNo = Me.FileNoTextbox.Text
+            _ptDataSource.LastName = Me.LastNameTextBox.Text
+            _ptDataSource.FirstName = Me.FirstNameTextBox.Text
+            _ptDataSource.MiddleName = Me.MiddleNameTextBox.Text
+            _ptDataSource.FullName = Me.FullNameTextBox.Text
+            _ptDataSource.Sex = Me.SexOptions.Value
+            _ptDataSource.BirthDate = Me.BirthDateDateTimePicker.Text
+            _ptDataSource.Street = Me.StreetTextBox.Text
+            _ptDataSource.City = Me.CityTextBox.Text
+            _ptDataSource.Province = Me.ProvinceTextBox.Text
+            _ptDataSource.Country = Me.CountryTextBox.Text
+            _ptDataSource.PostalCode = Me.PostalCodeTextBox.Text
+            _ptDataSource.HomePhone = Me.HomePhoneTextBox.Text
+            _ptDataSource.WorkPhone = Me.WorkPhoneTextBox.Text
+            _ptDataSource.CellPhone = Me.CellPhoneTextBox.Text
+            _ptDataSource.Email = Me.EMailTextBox.Text
+            _ptDataSource.Identifier = Me.IdentifierTextBox.Text
+            _ptDataSource.PatientAbbrev = Me.PatientAbbrevTextbox.Text
+            _ptDataSource.FileNo = Me.FileNoTextbox.Text
 
             ' The ID returned by the data layer replaces the current one, so a new patient gets
             ' its assigned ID.
-            Me.PatientID = _ptDataSouce.AddOrUpdatePatient(g_ConnectionString, g_UserID, g_HomeInstitutionID)
+            Me.PatientID = _ptDataSource.AddOrUpdatePatient(g_ConnectionString, g_UserID, g_HomeInstitutionID)
 
             Return True
 
@@ -428,16 +428,16 @@ Friend Class DemographicPanel
 
             ' DateDiff counts year boundaries crossed, not full years. A birth on the last day of
             ' a year, checked on the first day of the next, gives 1.
-            Dim knonw_age As Integer = CInt(DateDiff(DateInterval.Year, CDate(bd), Date.Today))
-            If CDate(bd).AddYears(knonw_age) > Date.Today Then
-                knonw_age -= 1
+            Dim knownAge As Integer = CInt(DateDiff(DateInterval.Year, CDate(bd), Date.Today))
+            If CDate(bd).AddYears(knownAge) > Date.Today Then
+                knownAge -= 1
             End If
 
             ' Ages of 10 or less, or 100 or more, need confirmation. Answering No keeps focus on
             ' the picker.
-            If knonw_age <= 10 Or knonw_age >= 100 Then
+            If knownAge <= 10 Or knownAge >= 100 Then
 
-                If MsgBox(String.Format(My.Resources.B046, knonw_age), vbQuestion + vbYesNo) = MsgBoxResult.Yes Then
+                If MsgBox(String.Format(My.Resources.B046, knownAge), vbQuestion + vbYesNo) = MsgBoxResult.Yes Then
 
                 Else
                     e.Cancel = True

@@ -166,7 +166,7 @@ Friend Class GrantAccessDialog
     ''' The group ID must fit a SmallInt (-32768 to 32767). The SelectedValue passed in is converted
     ''' to Short when the call is made.
     ''' </summary>
-    Private Sub GrantAccessToGroup(caseID As Integer, assceeGroupID As Short, canUpdate As Boolean)
+    Private Sub GrantAccessToGroup(caseID As Integer, accessGroupID As Short, canUpdate As Boolean)
         Dim cnn As New SqlConnection(g_ConnectionString)
         Try
             Dim grnAccCmd As New SqlCommand("cssp_GrantAccessToAccessGroup", cnn)
@@ -174,7 +174,7 @@ Friend Class GrantAccessDialog
             grnAccCmd.Parameters.Add("@CaseID", SqlDbType.Int, -1)
             grnAccCmd.Parameters("@CaseID").Value = caseID
             grnAccCmd.Parameters.Add("@GroupID", SqlDbType.SmallInt, -1)
-            grnAccCmd.Parameters("@GroupID").Value = assceeGroupID
+            grnAccCmd.Parameters("@GroupID").Value = accessGroupID
             grnAccCmd.Parameters.Add("@CanUpdate", SqlDbType.Bit, -1)
             grnAccCmd.Parameters("@CanUpdate").Value = canUpdate
             grnAccCmd.Parameters.Add("@MetaData", SqlDbType.Xml, -1)

@@ -9,7 +9,7 @@ Public Class sfmlParser
 
     Public Function ParseDataSet(ByVal dataDocument As String, ByVal dataSource As DataSet) As Boolean
         Dim resultCode As Boolean
-        _dataSrouce = dataSource
+        _dataSource = dataSource
 
         Try
             If dataDocument.Length > 0 Then
@@ -171,7 +171,7 @@ Public Class sfmlParser
     End Sub
 
     Public Function FindDataTable(ByVal tableName As String) As DataTable
-        For Each tab As DataTable In _dataSrouce.Tables
+        For Each tab As DataTable In _dataSource.Tables
             If String.Compare(tab.TableName, tableName, True) = 0 Then
                 Return tab
             End If
@@ -202,11 +202,11 @@ Public Class sfmlParser
         If oTable Is Nothing Then
             oTable = New DataTable(tableName)
         End If
-        _dataSrouce.Tables.Add(oTable)
+        _dataSource.Tables.Add(oTable)
 
         Return oTable
     End Function
 
-    Private _dataSrouce As DataSet
+    Private _dataSource As DataSet
 
 End Class

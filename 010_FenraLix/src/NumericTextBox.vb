@@ -12,7 +12,7 @@ Public Class NumericTextBox
         MyBase.OnKeyPress(e)
         ' Get numeric separators from current culture
         Dim nfi = CultureInfo.CurrentCulture.NumberFormat
-        Dim decimalSepartor = nfi.NumberDecimalSeparator
+        Dim decimalSeparator = nfi.NumberDecimalSeparator
         Dim groupSeparator = nfi.NumberGroupSeparator
         Dim negativeSign = nfi.NegativeSign
         ' Cultures that group with a non-breaking space accept an ordinary space instead, since
@@ -27,7 +27,7 @@ Public Class NumericTextBox
         ' text such as "1-2" can still reach the parse properties.
         If Char.IsDigit(e.KeyChar) Then
             ' Digits are OK
-        ElseIf keyInput.Equals(decimalSepartor) OrElse keyInput.Equals(groupSeparator) _
+        ElseIf keyInput.Equals(decimalSeparator) OrElse keyInput.Equals(groupSeparator) _
            OrElse keyInput.Equals(negativeSign) Then
             ' Decimal and negative separator are also OK
         ElseIf e.KeyChar = vbBack Then

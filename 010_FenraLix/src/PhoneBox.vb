@@ -30,18 +30,18 @@ Public Class PhoneBox
   Protected Overrides Sub OnValidating(ByVal e As System.ComponentModel.CancelEventArgs)
     MyBase.OnValidating(e)
 
-    Dim fomrattedone As String = FormatPhoneNo(MyBase.Text)
+    Dim formatted As String = FormatPhoneNo(MyBase.Text)
 
     ' A result shorter than 11 characters has fewer than seven digits, e.g. "555123" becomes
     ' "(555) 123", while seven digits already give "(555) 123-4". Answering No cancels and keeps
     ' focus.
-    If (fomrattedone.Length > 0 And fomrattedone.Length < 11) Then  'ext is optional
+    If (formatted.Length > 0 And formatted.Length < 11) Then  'ext is optional
       If MsgBox("Are you sure this is the right phone number?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Invalid phone number") <> MsgBoxResult.Yes Then
         e.Cancel = True
         Exit Sub
       End If
     End If
-    If Me.Text <> fomrattedone Then MyBase.Text = fomrattedone
+    If Me.Text <> formatted Then MyBase.Text = formatted
   End Sub
 
   Public Overrides Property Text() As String

@@ -41,12 +41,12 @@ Public Class SmallIconButton
 					Dim w As Integer = Me.ClientRectangle.Width - 1
 					Dim h As Integer = Me.ClientRectangle.Height - 1
 					e.Graphics.DrawRectangle(pn, New Rectangle(0, 0, w, h))
-					Dim checPoint(2) As Point
+					Dim checkPoints(2) As Point
 					' With a 20x20 client area the check runs through (2, 8), (8, 15) and (16, 3).
-					checPoint(0) = New Point(2, (h * 0.4))
-					checPoint(1) = New Point((w * 0.4), h - 4)
-					checPoint(2) = New Point(w - 3, (h * 0.15))
-					e.Graphics.DrawLines(pn, checPoint)
+					checkPoints(0) = New Point(2, (h * 0.4))
+					checkPoints(1) = New Point((w * 0.4), h - 4)
+					checkPoints(2) = New Point(w - 3, (h * 0.15))
+					e.Graphics.DrawLines(pn, checkPoints)
 				End Using
 		End Select
 	End Sub

@@ -23,7 +23,7 @@ Friend Class ToolsList
     ''' character.
     ''' </summary>
     Private Const CAT_PERSON As String = "C00"
-    Private Const CAT_SYSTEN_USER As String = "C02"
+    Private Const CAT_SYSTEM_USER As String = "C02"
     Private Const CAT_INSTITUTIONS As String = "E00"
 
     Private Const TYPE_PERSON As String = "C"
@@ -606,7 +606,7 @@ Friend Class ToolsList
                         If index >= 0 Then
                             EditPerson(index)
                         End If
-                    Case CAT_SYSTEN_USER
+                    Case CAT_SYSTEM_USER
                         If userID >= 0 Then
                             EditSystemUser(userID, userName)
                         End If
@@ -685,7 +685,7 @@ Friend Class ToolsList
                         Dim userName As String = ""
                         GetCurrentRowItems(userID, userName)
                         Select Case _id
-                            Case CAT_SYSTEN_USER
+                            Case CAT_SYSTEM_USER
                                 ' User 1 can never be deleted here; IDs of 0 or below are ignored
                                 ' without a message.
                                 If userID = 1 Then

@@ -31,8 +31,8 @@ Public Class CategoryTreeNode
   End Sub
 
 
-  Public Sub New(ByVal treeView As MyTreeView, ByVal categoryID As Integer, ByVal catetoryName As String)
-    MyBase.New(catetoryName)
+  Public Sub New(ByVal treeView As MyTreeView, ByVal categoryID As Integer, ByVal categoryName As String)
+    MyBase.New(categoryName)
     ImageIndex = 1
     SelectedImageIndex = 2
     _categoryID = categoryID
@@ -62,11 +62,11 @@ Public Class CategoryTreeNode
         cmd.Parameters.Add(New SqlParameter("@ParentCatID", _categoryID))
         conn.Open()
         Dim reader As SqlDataReader = cmd.ExecuteReader()
-        Dim ctegoryNode As CategoryTreeNode
+        Dim categoryNode As CategoryTreeNode
         While reader.Read()
           Dim catID As Integer = CType(reader("CategoryID"), Integer)
           ' Each new node adds itself to Me.Nodes and gets its own placeholder.
-          ctegoryNode = New CategoryTreeNode(Me, catID, reader("Desc").ToString)
+          categoryNode = New CategoryTreeNode(Me, catID, reader("Desc").ToString)
         End While
         reader.Close()
       Catch exp As Exception

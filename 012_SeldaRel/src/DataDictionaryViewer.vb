@@ -388,7 +388,7 @@ Public Class DataDictionaryViewer
         btnCatView.Checked = True
         btnTableView.Checked = False
         btnLayoutView.Checked = False
-        ShowHideSeachButtons(True)
+        ShowHideSearchButtons(True)
         mnuRefresh.Enabled = True
         mnuAdd.Enabled = True
         txtSearch.Enabled = True
@@ -567,7 +567,7 @@ Public Class DataDictionaryViewer
         btnCatView.Checked = False
         btnTableView.Checked = False
         btnLayoutView.Checked = True
-        ShowHideSeachButtons(False)
+        ShowHideSearchButtons(False)
 
         tsbtnExcel.Enabled = CanExport()
 
@@ -576,7 +576,7 @@ Public Class DataDictionaryViewer
     ''' <summary>
     ''' Also hides New Item and Refresh, so the page layout view offers neither add nor refresh.
     ''' </summary>
-    Private Sub ShowHideSeachButtons(status As Boolean)
+    Private Sub ShowHideSearchButtons(status As Boolean)
         tsbtnSearch.Visible = status
         txtSearch.Visible = status
         lblLookingFor.Visible = status

@@ -601,7 +601,7 @@ Public Class FormBase
         Dim vResult As Boolean = False
 
         ' Only the first incomplete mandatory element, in page order, is reported.
-        If GetIncomeleteElement(iPageNo, pgID, element) Then
+        If GetIncompleteElement(iPageNo, pgID, element) Then
             If MsgBox(String.Format("'{0}' is empty. Do you really want to submit and close the form?", element.Caption), MsgBoxStyle.Question Or MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 vResult = True
             Else
@@ -613,7 +613,7 @@ Public Class FormBase
         Return vResult
     End Function
 
-    Private Function GetIncomeleteElement(ByRef pageNo As Short, ByRef pageID As Short, ByRef element As PageElement) As Boolean
+    Private Function GetIncompleteElement(ByRef pageNo As Short, ByRef pageID As Short, ByRef element As PageElement) As Boolean
         Dim vResult As Boolean = False
         For i As Integer = 0 To Me.Controls.Count - 1
             If TypeOf (Me.Controls.Item(i)) Is PageBase Then

@@ -185,7 +185,7 @@ Public Class FormMapView
             Next
         Else
             If TypeOf xNode Is ElementTreeNode Then
-                If DirectCast(xNode, ElementTreeNode).Mathch(strSearch) Then
+                If DirectCast(xNode, ElementTreeNode).Match(strSearch) Then
                     xNode.BackColor = Color.LawnGreen
                     _numMatches += 1
                     ' The first match in depth-first tree order becomes the selected node.
@@ -523,7 +523,7 @@ Public Class FormMapView
             Me.PageID = pageID
         End Sub
 
-        Public Function Mathch(strSearch As String) As Boolean
+        Public Function Match(strSearch As String) As Boolean
 
             ' Only reached with non-empty text from SearchNode. An empty string would match
             ' through Contents, since IndexOf returns 0 for it.

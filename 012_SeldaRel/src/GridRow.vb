@@ -525,10 +525,10 @@ Public Class GridRow
     ''' The match ignores case and returns the first cell found. An empty name matches the first
     ''' cell that has no data field.
     ''' </summary>
-    Function GetElementByDataFieldName(dataFieleName As String) As PageElement
+    Function GetElementByDataFieldName(dataFieldName As String) As PageElement
         If Not _elements Is Nothing Then
             For i = 0 To _elements.Count - 1
-                If String.Compare(_elements(i).DataFieldName, dataFieleName, True) = 0 Then
+                If String.Compare(_elements(i).DataFieldName, dataFieldName, True) = 0 Then
                     Return _elements(i)
                 End If
             Next

@@ -1014,8 +1014,8 @@ Public Class PageBase
         For Each action As ActionItem In element.Actions.ActionItems
             If action.HandlerType = ActionItem.HandlerTypeEnums.OnDataChange Then
                 Dim elements As String() = action.Element.Split("|")
-                For Each elemntName In elements
-                    Dim childElement As PageElement = GetElementByID(elemntName)
+                For Each elementName In elements
+                    Dim childElement As PageElement = GetElementByID(elementName)
                     If childElement IsNot Nothing Then
                         If ValueMatch(value, action.OnValue) Then
                             If action.HasValueToChange Then childElement.SetElementValue(BuildSetValue(action.SetValue))
@@ -1536,9 +1536,9 @@ Public Class PageBase
                                 ' In EditMode a link opens only on Ctrl+click. Otherwise the click
                                 ' is reported as ElementClick. Opening a link returns at once,
                                 ' without a data change or a repaint.
-                                Dim excuteScript As Boolean = Not EditMode
-                                If Control.ModifierKeys = Keys.Control Then excuteScript = True
-                                If Not excuteScript Then
+                                Dim executeScript As Boolean = Not EditMode
+                                If Control.ModifierKeys = Keys.Control Then executeScript = True
+                                If Not executeScript Then
                                     RaiseEvent ElementClick(_selectedElement, New System.EventArgs)
                                 Else
                                     Dim lnkLabel As SLinkLabel = CType(_selectedElement, SLinkLabel)

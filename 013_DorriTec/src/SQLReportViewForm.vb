@@ -17,7 +17,7 @@ Public Class SQLReportViewForm
     Private _reportDetailsDataSet As SQLReportDetailsDataSet
     ''' <summary> Xml Fragment containing report details </summary>
     Private _reportDetails As String
-    Private _reortType As ScriptTextBox.ReportTypes
+    Private _reportType As ScriptTextBox.ReportTypes
     Private _autoFormat As Integer
     Private _autoFilter As Boolean
     Private _title As String
@@ -120,7 +120,7 @@ Public Class SQLReportViewForm
                 End If
 
                 ' Report types other than these two load nothing.
-                Select Case _reortType
+                Select Case _reportType
                     Case ScriptTextBox.ReportTypes.StoredProcedure
                         FetchAndPopulateStoredProcedureData()
 
@@ -158,7 +158,7 @@ Public Class SQLReportViewForm
             ' values.
             If reader.Read Then
                 _reportName = reader.Item("reportName").ToString()
-                _reortType = CType(reader!reportTypeID, ScriptTextBox.ReportTypes)
+                _reportType = CType(reader!reportTypeID, ScriptTextBox.ReportTypes)
                 _reportDetails = reader.Item("attributes").ToString()
             End If
 
