@@ -725,7 +725,6 @@ Public Class CSPSMain
     ''' </summary>
     Private Function LogonAuditData(useRealIPAddress As Boolean) As String
         Dim evtDataBuilder As New EventDataBuilder("LogonInfo")
-        Dim evtData As String
         Dim computerName As String
         Dim ipAddress As String
 
@@ -751,9 +750,7 @@ Public Class CSPSMain
             Next
         End If
 
-        evtData = evtDataBuilder.ToString()
-
-        Return evtData
+        Return evtDataBuilder.ToString()
 
     End Function
 

@@ -209,7 +209,7 @@ Public Class EventLogFilter
         End If
 
         ' Index 0 adds no time clause.
-        If ctlLogTime.SelectedIndex <> 0 Then
+        If ctlLogTime.SelectedIndex <> LoggedTime.LoggedTimeTypes.AnyTime Then
             ' The end is the start of tomorrow, so entries logged today fall inside the range.
             ' DateSerial rolls day overflow into the next month, so day 31 + 1 becomes day 1 of
             ' the following month.

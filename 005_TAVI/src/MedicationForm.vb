@@ -33,7 +33,7 @@ Public Class MedicationForm
         Module1.g_FormInfo = New FormInfoDataGroup(FormInfo)
         Module1.g_PatientInfo = New PatientInfoDataGroup
 
-        CType(Module1.g_PatientInfo, SDataGroup).LoadXML(PatientInfo)
+        Module1.g_PatientInfo.LoadXML(PatientInfo)
 
         ' FormData must not be Nothing. Opened again here, after the globals above, even when empty.
         Me.ctlMeds.FormData = FormData

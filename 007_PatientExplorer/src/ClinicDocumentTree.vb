@@ -643,7 +643,7 @@ Friend Class ClinicDocumentTree
                 ' chosen in the dialog is passed as the new one.
                 Dim targetInstitutionID As Integer = ptFolder.InstitutionID
                 Dim transferDialog As New TransferCaseDialog
-                transferDialog.PatientInfo = CType(g_PatientInfo, DalviZo.SDataGroup).ToXML
+                transferDialog.PatientInfo = g_PatientInfo.ToXML
                 transferDialog.CaseNode = tvMedicalRecords.SelectedNode
                 If transferDialog.ShowDialog = DialogResult.OK Then
                     Dim newTargetID As Integer = transferDialog.TransferTo

@@ -965,7 +965,7 @@ Friend Class FormListView
                     ' is passed along with the user and home institution.
                     If itemProperty.FormID > 0 And itemProperty.Locked Then
                         Dim frmUnlockReason As New PtDataAdaptor.UnlockReasonDialog
-                        If DirectCast(frmUnlockReason, Form).ShowDialog() = DialogResult.OK Then
+                        If frmUnlockReason.ShowDialog() = DialogResult.OK Then
 
                             If PtDataAdaptor.DataAdaptor.UnsigningForm(itemProperty.FormID, frmUnlockReason.Reason, g_UserID,
                                                                    CShort(g_HomeInstitutionID), g_ConnectionString) Then

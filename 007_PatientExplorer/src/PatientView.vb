@@ -310,7 +310,7 @@ Public Class PatientView
                             End If
                         End With
                     End If
-                    Me.ContextMenuStrip2.Show(CType(Me.ctlFormListView, Control), e.Location)
+                    Me.ContextMenuStrip2.Show(Me.ctlFormListView, e.Location)
                 End If
             End If
         End If
@@ -424,7 +424,7 @@ Public Class PatientView
                         ReopenStudyToolStripMenuItem.Enabled = .CanReopenCase
                     End With
                 End If
-                Me.ContextMenuStrip1.Show(CType(Me.ctlStudyTree, Control), e.Location)
+                Me.ContextMenuStrip1.Show(Me.ctlStudyTree, e.Location)
             End If
         End If
     End Sub

@@ -250,7 +250,7 @@ Partial Public Class MultchoiceBase
     ''' Enter commits at once; Validating covers leaving the box.
     ''' </summary>
     Private Sub _otherTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles _otherTextBox.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             ValidateOtherText()
         End If
     End Sub

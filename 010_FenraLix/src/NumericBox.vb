@@ -136,7 +136,7 @@ Public Class NumericBox
     End If
 
     ' Escape clears the box; both Backspace and Escape bypass the character filter.
-    If e.KeyChar = Chr(27) Then
+    If e.KeyChar = ChrW(Keys.Escape) Then
       Me.Text = String.Empty
       e.Handled = False
       Exit Sub

@@ -250,7 +250,7 @@ Public Class PHNBox
     End If
 
     ' Escape writes MyBase.Text directly, skipping the setter.
-    If e.KeyChar = Chr(27) Then
+    If e.KeyChar = ChrW(Keys.Escape) Then
       MyBase.Text = String.Empty
       e.Handled = False
       Exit Sub

@@ -81,7 +81,7 @@ Public Class PhoneBox
       Exit Sub
     End If
 
-    If e.KeyChar = Chr(27) Then
+    If e.KeyChar = ChrW(Keys.Escape) Then
       Me.Text = String.Empty
       e.Handled = False
       Exit Sub

@@ -160,7 +160,7 @@ Public Class SingleChoice
 
     <System.ComponentModel.Browsable(True), _
      System.ComponentModel.Category("Design"), _
-     System.ComponentModel.DefaultValue(100)> _
+     System.ComponentModel.DefaultValue(DEF_OTHER_TEXTBOX_WIDTH)> _
     Public Property OtherTextboxWidth() As Integer
         Get
             If AllowsOther Then
@@ -457,7 +457,7 @@ Public Class SingleChoice
             _ignoreClickAction = True
             Dim ctl As Control
             For Each ctl In Me.Controls
-                If TypeOf ctl Is CheckBox AndAlso CType(ctl, Control).TabIndex <> chk.TabIndex Then
+                If TypeOf ctl Is CheckBox AndAlso ctl.TabIndex <> chk.TabIndex Then
                     If CType(ctl, CheckBox).Checked Then CType(ctl, CheckBox).Checked = False
                 End If
             Next

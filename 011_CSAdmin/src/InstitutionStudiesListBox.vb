@@ -63,8 +63,7 @@ Public Class InstitutionStudiesListBox
             ' Errors are shown and then swallowed, so the list may be partly filled.
             MsgBox(ex.Message, vbCritical)
         Finally
-            ' A State of 1 is ConnectionState.Open.
-            If conn IsNot Nothing AndAlso conn.State = 1 Then
+            If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
                 conn.Close()
             End If
         End Try
@@ -101,7 +100,7 @@ Public Class InstitutionStudiesListBox
             Catch ex As Exception
                 MsgBox(ex.Message, vbCritical)
             Finally
-                If conn IsNot Nothing AndAlso conn.State = 1 Then
+                If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
                     conn.Close()
                 End If
             End Try
@@ -158,7 +157,7 @@ Public Class InstitutionStudiesListBox
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical)
         Finally
-            If conn IsNot Nothing AndAlso conn.State = 1 Then
+            If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
                 conn.Close()
             End If
         End Try
@@ -183,7 +182,7 @@ Public Class InstitutionStudiesListBox
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical)
         Finally
-            If conn IsNot Nothing AndAlso conn.State = 1 Then
+            If conn IsNot Nothing AndAlso conn.State = ConnectionState.Open Then
                 conn.Close()
             End If
         End Try

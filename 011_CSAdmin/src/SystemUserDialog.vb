@@ -219,7 +219,7 @@ Friend Class SystemUserDialog
 
         Dim viewAsEmail As Boolean
 
-        If (ctlAuthenticationType.Value = 0) Then
+        If (ctlAuthenticationType.Value = AuthenticationTypeBox.AuthenticationTyps.System) Then
             viewAsEmail = txtUserName.Text.IndexOf("@") > 0
         Else
             viewAsEmail = txtUserName.Text.IndexOf("\") > 0

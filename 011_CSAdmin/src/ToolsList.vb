@@ -391,7 +391,7 @@ Friend Class ToolsList
     ''' exits here because TextChanged has already applied a prefix filter.
     ''' </summary>
     Private Sub txtSearch_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtSearch.KeyPress
-        If e.KeyChar = ChrW(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             Dim searchString As String = txtSearch.Text.Trim
             If searchString.Length > 1 Then
                 Dim dv As DataView = New DataView(_dataSource)

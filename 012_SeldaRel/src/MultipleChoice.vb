@@ -458,13 +458,12 @@ Partial Public Class MultipleChoice
                 _locations.Parse(value.ToString)
             Case "location", "location2"
                 ' here we have to handle both styles of location
-                Dim temp = value
                 ' A ";" or "^" after the first character marks a list of locations. Anything else
                 ' is added as a single location.
-                If (temp.IndexOf(";") > 0) Or (temp.IndexOf("^") > 0) Then
-                    _locations.Parse(temp)
+                If (value.IndexOf(";") > 0) Or (value.IndexOf("^") > 0) Then
+                    _locations.Parse(value)
                 Else
-                    _locations.AddLocation(temp)
+                    _locations.AddLocation(value)
                 End If
             Case "locationother"
                 _locationOther.Parse(value.ToString)

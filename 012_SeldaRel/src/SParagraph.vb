@@ -358,7 +358,6 @@ Public Class SParagraph
 	''' instance.
 	''' </summary>
 	Public Function Clone() As SParagraph
-		Dim lbl As SParagraph = Me.MemberwiseClone
-		Return lbl
+		Return Me.MemberwiseClone
 	End Function
 End Class

@@ -537,14 +537,13 @@ Public Class SingleChoice
                 ' new answer.
                 _textVisible = ParseTrueFalse(value)
             Case "location", "location2"
-                Dim v As String = value.ToString
                 ' A semicolon or caret after the first character marks a list of locations.
                 ' Anything else is added as one more location, so repeated Location entries add
                 ' up.
-                If v.IndexOf(";") > 0 Or v.IndexOf("^") > 0 Then
-                    _locations.Parse(v)
+                If value.IndexOf(";") > 0 Or value.IndexOf("^") > 0 Then
+                    _locations.Parse(value)
                 Else
-                    _locations.AddLocation(v)
+                    _locations.AddLocation(value)
                 End If
             Case "locations"
                 _locations.Parse(value)
