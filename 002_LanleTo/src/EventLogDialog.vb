@@ -7,7 +7,7 @@ Friend Class EventLogDialog
     Public Property EventLogID As Integer
     Public Property LanguageID As Integer
 
-    Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles OKToolStripButton.Click
+    Private Sub OKToolStripButton_Click(sender As Object, e As EventArgs) Handles OKToolStripButton.Click
         DialogResult = System.Windows.Forms.DialogResult.OK
 
         Me.Close()
@@ -70,14 +70,14 @@ Friend Class EventLogDialog
         RestoreToolStripButton.Visible = _showOpenButton
     End Sub
 
-    Private Sub CopyButton_Click(sender As Object, e As EventArgs) Handles CopyToolStripButton.Click
+    Private Sub CopyToolStripButton_Click(sender As Object, e As EventArgs) Handles CopyToolStripButton.Click
         ' Everything is selected first, so the whole log view is copied, whatever the user had
         ' selected.
         WebBrowser1.Document.ExecCommand("SelectAll", False, Nothing)
         WebBrowser1.Document.ExecCommand("Copy", False, Nothing)
     End Sub
 
-    Private Sub OpenFormButton_Click(sender As Object, e As EventArgs) Handles OpenToolStripButton.Click
+    Private Sub OpenToolStripButton_Click(sender As Object, e As EventArgs) Handles OpenToolStripButton.Click
         ' Load form content from log
         If _logFile.Length > 0 Then
             Try

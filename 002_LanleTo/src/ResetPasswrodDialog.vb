@@ -58,7 +58,7 @@ Public Class ResetPasswrodDialog
         EnableOKButton()
     End Sub
 
-    Private Sub TextBox2_TextChanged(sender As Object, e As EventArgs) Handles AnswerTextBox.TextChanged
+    Private Sub AnswerTextBox_TextChanged(sender As Object, e As EventArgs) Handles AnswerTextBox.TextChanged
         EnableOKButton()
     End Sub
 

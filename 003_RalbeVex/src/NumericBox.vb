@@ -80,7 +80,7 @@ Public Class NumericBox
         End Set
     End Property
 
-    Private Sub ucPhone_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
+    Private Sub NumericBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         e.Handled = False
         If e.KeyChar = Microsoft.VisualBasic.ChrW(Keys.Back) Then Exit Sub
         If e.KeyChar = Microsoft.VisualBasic.ChrW(Keys.Escape) Then

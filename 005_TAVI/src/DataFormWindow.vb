@@ -27,7 +27,7 @@ Public Class DataFormWindow
     ''' </summary>
     Public Sub New()
         InitializeComponent()
-        ' F2 (PageBase_KeyUp) must reach the window whichever control has the focus.
+        ' F2 (DataFormWindow_KeyUp) must reach the window whichever control has the focus.
         Me.KeyPreview = True
 
         g_UserInfo = New PtDataAdaptor.UID()
@@ -129,7 +129,7 @@ Public Class DataFormWindow
 
     Public Property DataReview As Boolean
 
-    Private Sub form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub DataFormWindow_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Try
             g_PatientInfo.LoadXML(PatientInfo)
@@ -350,7 +350,7 @@ Public Class DataFormWindow
         _dataForm.Select()
     End Sub
 
-    Private Sub PageBase_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
+    Private Sub DataFormWindow_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.F2 Then
             Dim dataDict As DataDictionaryForm = New DataDictionaryForm()
             dataDict.UserID = g_UserInfo.UserID
@@ -651,7 +651,7 @@ Public Class DataFormWindow
     End Sub
 
 
-    Private Sub tsbtnResetZoom_Click(sender As Object, e As EventArgs) Handles tsbtnZoomNormal.Click
+    Private Sub tsbtnZoomNormal_Click(sender As Object, e As EventArgs) Handles tsbtnZoomNormal.Click
         If Not _dataForm Is Nothing Then
             _dataForm.ZoomRatio = 1
             My.Settings.zoomRatio = 1
@@ -742,7 +742,7 @@ Public Class DataFormWindow
     ''' returns before any setting is written here. No discards the changes; Yes submits before
     ''' closing.
     ''' </summary>
-    Private Sub TAVIQoLWindow_Closing(sender As Object, e As ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub DataFormWindow_Closing(sender As Object, e As ComponentModel.CancelEventArgs) Handles MyBase.Closing
         If Not _dataForm Is Nothing AndAlso _dataForm.IsDataChanged Then
             Dim rst As MsgBoxResult = MsgBox(My.Resources.T015, MsgBoxStyle.YesNoCancel)
             Select Case rst

@@ -28,7 +28,7 @@ Public Class MedicationForm
     ''' UserInfo, FormInfo and PatientInfo must be set before the form is shown, because Load parses
     ''' them here.
     ''' </summary>
-    Private Sub form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub MedicationForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Module1.g_UserInfo = New UID(UserInfo)
         Module1.g_FormInfo = New FormInfoDataGroup(FormInfo)
         Module1.g_PatientInfo = New PatientInfoDataGroup

@@ -94,7 +94,7 @@ Friend Class StopReason
         BuildValue()
     End Sub
 
-    Private Sub ctlDetails_TextChanged(sender As Object, e As EventArgs) Handles ctlSpecify.TextChanged
+    Private Sub ctlSpecify_TextChanged(sender As Object, e As EventArgs) Handles ctlSpecify.TextChanged
         BuildValue()
     End Sub
 

@@ -138,7 +138,7 @@ Public Class QAQuestionItem
         FlowLayoutPanel1.AutoScrollPosition = New Point(0, qa.Top - FlowLayoutPanel1.AutoScrollPosition.Y)
     End Sub
 
-    Private Sub QAPanel_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub QAQuestionItem_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         _itemWidth = LayoutChats()
     End Sub
 

@@ -217,7 +217,7 @@ Friend Class ClinicDocumentTree
         End If
     End Sub
 
-	Private Sub tvSystemTools_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles tvMedicalRecords.BeforeExpand
+	Private Sub tvMedicalRecords_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles tvMedicalRecords.BeforeExpand
 		ExpandNode(e.Node)
 	End Sub
 

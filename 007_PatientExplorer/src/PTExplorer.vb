@@ -104,7 +104,7 @@ Public Class PTExplorer
         End Set
     End Property
 
-    Private Sub panPatientSearch_PatientSelected(sender As Object, e As EventArgs) Handles ctlPTSearchPanel.PatientSelected
+    Private Sub ctlPTSearchPanel_PatientSelected(sender As Object, e As EventArgs) Handles ctlPTSearchPanel.PatientSelected
         ' The view starts disabled and is enabled by the first selection with an ID above zero.
         ' Nothing here disables it again, so later selections, even of ID 0, still reach Open.
         If ctlPtView.Enabled = False And Me.ctlPTSearchPanel.SelectedPatientID > 0 Then

@@ -162,7 +162,7 @@ Public Class PatientView
         End Set
     End Property
 
-    Private Sub panPatientSearch_PatientSelected(sender As Object, e As EventArgs) Handles ctlPTSearchPanel.PatientSelected
+    Private Sub ctlPTSearchPanel_PatientSelected(sender As Object, e As EventArgs) Handles ctlPTSearchPanel.PatientSelected
         Me.Cursor = Cursors.WaitCursor
 
         Try
@@ -234,7 +234,7 @@ Public Class PatientView
     ''' <summary>
     ''' Focus given to this control is passed straight to the search panel.
     ''' </summary>
-    Private Sub PTExplorer_GotFocus(sender As Object, e As EventArgs) Handles Me.GotFocus
+    Private Sub PatientView_GotFocus(sender As Object, e As EventArgs) Handles Me.GotFocus
         ctlPTSearchPanel.Focus()
     End Sub
 

@@ -116,7 +116,7 @@ Friend Class TaskPanel
         End With
     End Sub
 
-    Private Sub ctlMedicalHistory_AfterSelect(sender As Object, e As EventArgs) Handles ctlClinicDocuments.AfterSelect
+    Private Sub ctlClinicDocuments_AfterSelect(sender As Object, e As EventArgs) Handles ctlClinicDocuments.AfterSelect
         ' Copied before raising so handlers read the new value.
         Me.SelectedItem = ctlClinicDocuments.SelectedItem
         RaiseEvent AfterSelect(Me, e)

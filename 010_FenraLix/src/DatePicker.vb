@@ -315,7 +315,7 @@ Public Class DatePicker
     ''' Runs after validation succeeds. It rewrites full dates in the box into long date format
     ''' before storing them.
     ''' </summary>
-    Private Sub txtDate_Validated(sender As Object, e As EventArgs) Handles Me.Validated
+    Private Sub DatePicker_Validated(sender As Object, e As EventArgs) Handles Me.Validated
         Dim strDate As String = txtDate.Text.Trim()
 
         If strDate.Length > 0 AndAlso IsDate(strDate) AndAlso IsFullDate(strDate) Then

@@ -385,7 +385,7 @@ Public Class OptionBox
         RelocateDropdownButton()
     End Sub
 
-    Private Sub btnShowMonthSelector_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPopup.SizeChanged
+    Private Sub btnPopup_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPopup.SizeChanged
         RelocateDropdownButton()
     End Sub
 

@@ -46,7 +46,7 @@ Public Class SingleChoiceForm
 		SelectedValue = ctlSingleChoice.Value
 	End Sub
 
-	Private Sub YearMonthPickerForm_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
+	Private Sub SingleChoiceForm_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
 		If e.KeyCode = KeyToHidePicker Then
 			SelectedValue = ctlSingleChoice.Value
 			Hide()

@@ -51,14 +51,14 @@ Partial Public Class TimeBox
 		Return retVal
 	End Function
 
-	Private Sub DateBox_Validated(sender As Object, e As EventArgs) Handles Me.Validated
+	Private Sub TimeBox_Validated(sender As Object, e As EventArgs) Handles Me.Validated
 		Dim curValue As String = GetInputTime()
 		' This runs only when validation was not cancelled, so the setter just normalizes, e.g.
 		' "9:5" becomes "09:05".
 		If curValue.Length > 0 Then Text = curValue
 	End Sub
 
-	Private Sub DateBox_Validating(sender As Object, e As CancelEventArgs) Handles Me.Validating
+	Private Sub TimeBox_Validating(sender As Object, e As CancelEventArgs) Handles Me.Validating
 		Dim curValue As String = GetInputTime()
 		If curValue.Length > 0 AndAlso GetTime(curValue).Length = 0 Then
 			MsgBox("Invalid time. Please enter date in ""HH:MM"" format.", MsgBoxStyle.Critical)

@@ -59,7 +59,7 @@ Friend Class GroupPersonDialog
     End Sub
 
 
-    Private Sub AFTriageDialog_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+    Private Sub GroupPersonDialog_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         ' This must run before the institution list is filled, because it sets _institutionID,
         ' which the loop below uses to choose the selection.
         OpenGroupPersonItem()

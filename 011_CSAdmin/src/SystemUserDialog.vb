@@ -203,7 +203,7 @@ Friend Class SystemUserDialog
         End Try
     End Sub
 
-    Private Sub cboInstitution_SelectedIndexChanged_1(sender As Object, e As EventArgs) Handles cboInstitution.SelectedIndexChanged
+    Private Sub cboInstitution_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboInstitution.SelectedIndexChanged
         ' Selecting the third institution or any later one turns CanViewPatientID on. Nothing here
         ' turns it off, and indexes 0 and 1 leave it as it is.
         If CanViewPatientIDCheckBox.Checked = False Then
@@ -255,7 +255,7 @@ Friend Class SystemUserDialog
         End If
     End Sub
 
-    Private Sub AuthenticationTypeBox1_ValueChanged(sender As Object, e As EventArgs) Handles ctlAuthenticationType.ValueChanged
+    Private Sub ctlAuthenticationType_ValueChanged(sender As Object, e As EventArgs) Handles ctlAuthenticationType.ValueChanged
         If (ctlAuthenticationType.Value = AuthenticationTypeBox.AuthenticationTyps.Windows) Then
             lblUserName.Text = My.Resources.C200
         Else

@@ -41,7 +41,7 @@ Public Class DataDictionaryForm
     End Property
 
     'Form methods
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub DataDictionaryForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         tmrStart.Start()
         WindowState = FormWindowState.Maximized
     End Sub

@@ -356,7 +356,7 @@ Public Class DataDictionaryViewer
         End Using
     End Function
 
-    Private Sub DataTableView1_ItemDoubleClick(sender As Object, e As DDItemDoubleClickEventArgs) Handles ctlDataTableView.ItemDoubleClick
+    Private Sub ctlDataTableView_ItemDoubleClick(sender As Object, e As DDItemDoubleClickEventArgs) Handles ctlDataTableView.ItemDoubleClick
 
         ' Switch to the category view first so the item opens in a visible, refreshed tree.
         ViewType = ViewTypes.Category
@@ -434,11 +434,11 @@ Public Class DataDictionaryViewer
 
     End Sub
 
-    Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles mnuRefresh.Click
+    Private Sub mnuRefresh_Click(sender As Object, e As EventArgs) Handles mnuRefresh.Click
         RePopulate()
     End Sub
 
-    Private Sub DdViewer1_ViewTypeChanged(sender As Object, e As EventArgs) Handles ctlDdViewer.ViewTypeChanged
+    Private Sub ctlDdViewer_ViewTypeChanged(sender As Object, e As EventArgs) Handles ctlDdViewer.ViewTypeChanged
         tsbtnExcel.Enabled = CanExport()
 
     End Sub

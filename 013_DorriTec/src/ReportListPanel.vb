@@ -158,7 +158,7 @@ Public Class ReportListPanel
         End If
     End Sub
 
-    Private Sub AdmReportsDataGridView_CellDoubleClick1(sender As Object, e As DataGridViewCellEventArgs) Handles AdmReportsDataGridView.CellDoubleClick
+    Private Sub AdmReportsDataGridView_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles AdmReportsDataGridView.CellDoubleClick
         OpenReport()
     End Sub
 
