@@ -4,7 +4,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 bash db/start.sh
-dotnet build 002_LanleTo/src/LanleTo.vbproj -nologo -v q
+dotnet build LanleTo/src/LanleTo.vbproj -nologo -v q
 export MONO_IOMAP=all
-exe=002_LanleTo/src/bin/Debug/LanleTo.exe
+exe=LanleTo/src/bin/Debug/LanleTo.exe
 if [ -n "${DISPLAY:-}" ]; then exec mono "$exe"; else exec xvfb-run -a mono "$exe"; fi
