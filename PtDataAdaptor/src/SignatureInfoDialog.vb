@@ -9,7 +9,7 @@ Public Class SignatureInfoDialog
 
     Public Property SignatureTime As String
 
-    Private unsignRequested As Boolean
+    Private _unsignRequested As Boolean
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         Me.DialogResult = DialogResult.OK
@@ -32,13 +32,13 @@ Public Class SignatureInfoDialog
 
 
     Private Sub btnUnsign_Click(sender As Object, e As EventArgs) Handles btnUnsign.Click
-        unsignRequested = True
+        _unsignRequested = True
         Me.DialogResult = DialogResult.Cancel
         Me.Close()
     End Sub
 
     Private Sub SignatureInfoDialog_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        If Not unsignRequested Then Me.DialogResult = DialogResult.OK
+        If Not _unsignRequested Then Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub SignatureInfoDialog_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
