@@ -161,7 +161,7 @@ Public Class DalviZo
         IsMandatory = False
         If code.Length > 0 Then
             Dim dg = GetDataGroup(category, catDesc)
-            If dg IsNot Nothing Then Return dg.GetValueByCode(code).Length > 0
+            If dg IsNot Nothing AndAlso dg.GetElementByCode(code) IsNot Nothing Then Return dg.GetElementByCode(code).Mandatory
         End If
     End Function
 

@@ -39,6 +39,16 @@ Public Class DalviZoTests
     End Sub
 
     <Fact>
+    Public Sub FieldRegisteredAsMandatoryIsMandatoryWhateverItsValue()
+        Dim form As New DalviZo()
+        form.AddElement("Vitals", "Vital signs", "Weight", False, True, "V001", "Weight", "", "txtWeight", True, 1, "Numeric")
+        form.AddElement("Vitals", "Vital signs", "Height", False, True, "V002", "Height", "", "txtHeight", False, 1, "Numeric")
+        form.Update("Vitals", "Height", "170", True, True)
+        Assert.True(form.IsMandatory("Vitals", "Vital signs", "V001"))
+        Assert.False(form.IsMandatory("Vitals", "Vital signs", "V002"))
+    End Sub
+
+    <Fact>
     Public Sub PatientInfoHidesIdentifyingFieldsUnlessTheViewerMaySeeThem()
         Dim patient As New PatientInfoDataGroup()
         patient.LastName = "Doe"
