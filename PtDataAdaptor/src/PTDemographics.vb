@@ -198,7 +198,7 @@ Public Class PTDemographics
             End If
             If String.Compare(_sex, v, True) <> 0 Then
                 _sex = v
-                _dg.SetValue("Sex", value.TrimEnd)
+                _dg.SetValue("Sex", If(value, String.Empty).TrimEnd)
                 _dataChanged = True
             End If
         End Set

@@ -159,6 +159,8 @@ DELETE FROM SystemUser WHERE UserID = @u; DELETE FROM Person WHERE PersonID = @u
                 Dim again As New PTDemographics()
                 again.OpenPatient(pt.PatientID, Conn, Admin, 1)
                 Assert.Equal("VICTORIA", again.City)
+                again.Sex = Nothing
+                Assert.Equal("", again.Sex)
 
                 ' The patient panel's abbreviation check: taken at the institution, except by the patient being edited.
                 Dim taken = Function(abbrev As String, inst As Integer, exclude As Integer) Column("CALL usp_IsPatientAbbrevExists(@p0, @p1, @p2)", 0, abbrev, inst, exclude).Count > 0
