@@ -500,7 +500,7 @@ Public Class PTDemographics
     Public Sub AddNewPatient(ByVal institutionID As Integer)
         Clear()
         _dataChanged = False
-        _dg.GUID = System.Guid.NewGuid.ToString
+        Me.GUID = System.Guid.NewGuid.ToString
     End Sub
 
     ''' <summary>

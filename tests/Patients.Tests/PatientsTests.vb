@@ -143,6 +143,7 @@ DELETE FROM SystemUser WHERE UserID = @u; DELETE FROM Person WHERE PersonID = @u
                 Dim fileNo = "S001" & series.ToString("D4")
                 Dim pt = AddPatient("T14A", fileNo)
                 Assert.Equal(series + 1, LastFileNo(3))
+                Assert.Equal(36, Scalar("SELECT GUID FROM Patient WHERE PatientID = @p0", pt.PatientID).ToString().Length)
 
                 Dim back As New PTDemographics()
                 Assert.True(back.OpenPatient(pt.PatientID, Conn, Admin, 1))
