@@ -359,10 +359,12 @@ Partial Public Class MultipleChoice
     End Function
 
     Public Overrides Sub Parse(xNode As XmlNode)
-        ' Caption, Other flag, values and texts are reset before reading, so a re-parse does not
-        ' keep old settings.
+        ' Caption, Other flag, values, texts and answer locations are reset before reading, so a
+        ' re-parse does not keep old settings. The locations keep the element's offset.
         _caption.Clear()
         _hasCaption = False
+        _locations.Clear()
+        _locations.Offset = Offset
 
         ' The earlier flag is kept to detect whether this parse turns Other on or off.
         Dim oldAllowOther As Boolean = _allowOther

@@ -449,6 +449,9 @@ Public Class SingleChoice
         _hasCaption = False
         _texts = String.Empty
         _values = String.Empty
+        ' The answer locations keep the element's offset.
+        _locations.Clear()
+        _locations.Offset = Offset
 
         MyBase.Parse(xNode)
 

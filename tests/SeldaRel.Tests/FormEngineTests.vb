@@ -143,6 +143,24 @@ Public Class FormEngineTests
     End Sub
 
     <Fact>
+    Public Sub AChoiceParsedAgainPutsItsAnswersAtTheNewLocations()
+        Dim node = Function(tag As String, y As Integer) New Xml.XmlDocument() With {.InnerXml = String.Format(
+            "<{0} id=""c"" values=""A|B""><location>10,{1}</location><location>100,{1}</location></{0}>", tag, y)}.DocumentElement
+        Dim choices As PageElement() = {New MultipleChoice(SystemFonts.DefaultFont, New Styles(), "Vitals"),
+                                        New SingleChoice(SystemFonts.DefaultFont, New Styles(), "Vitals")}
+        For Each choice In choices
+            Dim tag = If(TypeOf choice Is MultipleChoice, "multichoice", "singlechoice")
+            choice.Parse(node(tag, 10))
+            choice.Parse(node(tag, 200))
+            Using sheet As New Bitmap(300, 300), canvas = Graphics.FromImage(sheet)
+                choice.Draw(canvas, PageElement.DrawModes.Screen)
+            End Using
+            Assert.True(choice.HitTest(New Point(14, 206)), tag)
+            Assert.Equal("A", choice.GetElementValue())
+        Next
+    End Sub
+
+    <Fact>
     Public Sub FormMapShowsTheMissingFieldsAndGoesToTheSelectedOne()
         Dim form = OpenForm("")
         Dim map As New FormMapView With {.FormName = "Vitals"}
