@@ -85,8 +85,8 @@ Public Class DataIO
                             ' column types on import.
                             ds.WriteXml(tmpFN, XmlWriteMode.WriteSchema)
                             Dim data As String = My.Computer.FileSystem.ReadAllText(tmpFN)
-                            ' OutputPatientDataEncrypt swallows its own exceptions, so a failed
-                            ' encryption or write still reaches res = True.
+                            ' A failed encryption or write in OutputPatientDataEncrypt throws to the
+                            ' handler below, so res stays False.
                             OutputPatientDataEncrypt(data, fileName)
                             My.Computer.FileSystem.DeleteFile(tmpFN)
                         Else
@@ -830,7 +830,7 @@ Public Class DataIO
         Return strResult
     End Function
     ''' <summary>
-    ''' Any exception is swallowed, so the caller cannot tell whether the file was written.
+    ''' Any exception is passed on, so the caller can tell that the file was not written.
     ''' </summary>
     Private Sub OutputPatientDataEncrypt(text As String, fileName As String)
         Try
@@ -841,7 +841,7 @@ Public Class DataIO
             'write the export string to a file
             My.Computer.FileSystem.WriteAllText(fileName, sResult, False)
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 #End Region

@@ -139,6 +139,8 @@ Public Class DataIOTests
         Assert.True(New LanleTo.DataIO(Source).ExportPatientData(patientID, encrypted, True))
         Assert.True(New LanleTo.DataIO(Source).ExportPatientData(patientID, plain, False))
         Assert.False(File.ReadAllText(encrypted).StartsWith("<"))
+        ' An encrypted file that cannot be written is no export.
+        Assert.False(New LanleTo.DataIO(Source).ExportPatientData(patientID, Path.Combine(encrypted, "none.jcmdat"), True))
 
         Dim first, second As Integer
         WithModals(Sub() first = New LanleTo.DataIO(Imported).ImportPatientData(encrypted, 1, 1))
