@@ -277,9 +277,10 @@ Public Class EventLogFilter
 
                 Dim objDS As New [EventLogFilterDataSet]
                 objDS.ReadXml(dlgOpen.FileName)
+                ' The period control holds the dates that DoSearch reads for a custom period.
+                ctlLogTime.StartDate = objDS.StartDate
+                ctlLogTime.EndDate = objDS.EndDate
                 ctlLogTime.SelectedIndex = objDS.TimeType
-                StartDate = objDS.StartDate
-                EndDate = objDS.EndDate
                 ' Combo positions are stored in the settings file, not IDs. If a lookup procedure
                 ' returns rows in a different order, a loaded file selects different entries.
                 cboLevel.SelectedIndex = objDS.Level

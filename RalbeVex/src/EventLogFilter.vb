@@ -282,9 +282,10 @@ Public Class EventLogFilter
                 Dim ds As New EventLogFilterDataSet
                 ds.ReadXml(dlg.FileName)
 
+                ' The period control holds the dates that DoSearch reads for a custom period.
+                ctlLogTime.StartDate = ds.StartDate
+                ctlLogTime.EndDate = ds.EndDate
                 ctlLogTime.SelectedIndex = ds.TimeType
-                StartDate = ds.StartDate
-                EndDate = ds.EndDate
                 ' Saved values are list positions, not IDs. A file restores the intended items
                 ' only while the lists come back with the same items in the same order.
                 cboLevel.SelectedIndex = ds.Level

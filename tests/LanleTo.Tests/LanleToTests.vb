@@ -99,4 +99,25 @@ Public Class LanleToTests
         End Using
         IO.File.Delete(file)
     End Sub
+
+    <Fact>
+    Public Sub SavedEventLogFilterComesBackWithItsCustomPeriod()
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
+        Dim filter As New LanleTo.EventLogFilter With {.Dock = DockStyle.Fill}
+        Using host As New Form()
+            host.Controls.Add(filter)
+            host.Show()
+            filter.Open(Prod)
+            Dim period = CType(filter.Controls.Find("ctlLogTime", True)(0), LanleTo.LoggedTime)
+            Dim strip = CType(filter.Controls.Find("ToolStrip1", True)(0), ToolStrip)
+            period.SelectedIndex = LanleTo.LoggedTime.LoggedTimeTypes.Custom
+            filter.StartDate = #2026-12-01#
+            filter.EndDate = #2026-12-05#
+            WithFile(file, Sub() strip.Items("tbtnSave").PerformClick())
+            strip.Items("tbtnReset").PerformClick()
+            WithFile(file, Sub() strip.Items("tbtnLoad").PerformClick())
+            Assert.Contains(String.Format("BETWEEN '{0}'", #2026-12-01#.ToUniversalTime), filter.SearchCondition)
+        End Using
+        IO.File.Delete(file)
+    End Sub
 End Class
